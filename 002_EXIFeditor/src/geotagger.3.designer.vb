@@ -1,0 +1,4 @@
+Partial Class geotagger
+    Inherits System.Windows.Forms.Form
+
+End Class
