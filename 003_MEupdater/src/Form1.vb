@@ -201,7 +201,7 @@ Public Class Form1
 
             For Each soubor In System.IO.Directory.GetFiles(ExtractedTmpPath, "*.*", IO.SearchOption.AllDirectories)
                 ProgressBar2.Value += 1
-                nsoubor = soubor.Replace(ExtractedTmpPath & "\MetaEditor\", "") ' only relative path
+                nsoubor = soubor.Replace(System.IO.Path.Combine(ExtractedTmpPath, "MetaEditor") & System.IO.Path.DirectorySeparatorChar, "") ' only relative path
                 Label8.Text = "Processing " & nsoubor & "..."
                 My.Application.DoEvents()
                 ' absulite path
