@@ -156,7 +156,7 @@ Module Module1
                 Console.WriteLine()
                 Dim ImgMD As Metadata = New Metadata(file)
                 ImgMD.ReadAllMetadata()
-                MData = ImgMD.Metadata
+                MData = ImgMD.y
                 ' The file's own folder is passed so that each photo is written in place.
                 Log = ImgMD.ZapsatBezRekomprese(SeznamZmenCMD, True, Path.GetDirectoryName(file), "", TIFFCompression)
 
@@ -284,7 +284,7 @@ Module Module1
                     ImgMD = Nothing
                     ImgMD = New Metadata(sourcefile)
                     ImgMD.ReadAllMetadata()
-                    MData = ImgMD.Metadata
+                    MData = ImgMD.y
 
                     ' "Or" evaluates both sides. The FORCE switch makes a photo with existing GPS
                     ' data eligible again.
@@ -469,7 +469,7 @@ Module Module1
                             MD = CType(MDDT.Select("id=" & ID.ToString)(0), MDXMLclass.metadataRow)
                             ' Tags of the original are looked up by their tag name from the
                             ' metadata table.
-                            tag = CType(OriginalMetaData.Metadata(MD.TagName), Metadata.MD_row)
+                            tag = CType(OriginalMetaData.y(MD.TagName), Metadata.MD_row)
                             If Not MD Is Nothing Then
                                 PopisZmen_list.Add( _
                                     New PopisZmen(MD.Tag, MD.TagClass & "." & _
@@ -710,7 +710,7 @@ Module Module1
                 'nacist data z originalniho a ciloveho souboru
                 Dim SourceMetaData As New Metadata(file)
                 SourceMetaData.ReadAllMetadata()
-                MData = SourceMetaData.Metadata
+                MData = SourceMetaData.y
                 ' Each source tag gets a row, which is marked selected unless it appears in the
                 ' exclude list.
                 For Each tag In MData.Values

@@ -318,15 +318,15 @@ Public Class CopyMetadata
             Next
             Select Case operace
                 Case CopyMetadata.OperationType.Copy
-                    Me.log = md.ZapsatBezRekomprese(zmeny, Path.GetDirectoryName(CilovySoubor), , , TiffCompressOption.None)
+                    Me.log = md.ZapsatBezRekomprese(zmeny, False, Path.GetDirectoryName(CilovySoubor), , TiffCompressOption.None)
                 Case CopyMetadata.OperationType.Move
                     ' The target is written before anything is removed from the source, so if this
                     ' write throws, the Catch is reached and the source keeps its tags. Me.log
                     ' holds only the result of the second write.
-                    Me.log = md.ZapsatBezRekomprese(zmeny, Path.GetDirectoryName(CilovySoubor), , , TiffCompressOption.None)
-                    Me.log = md.ZapsatBezRekomprese(zmeny_del, Path.GetDirectoryName(ZdrojovySoubor), , , TiffCompressOption.None)
+                    Me.log = md.ZapsatBezRekomprese(zmeny, False, Path.GetDirectoryName(CilovySoubor), , TiffCompressOption.None)
+                    Me.log = md.ZapsatBezRekomprese(zmeny_del, False, Path.GetDirectoryName(ZdrojovySoubor), , TiffCompressOption.None)
                 Case CopyMetadata.OperationType.Delete
-                    Me.log = md.ZapsatBezRekomprese(zmeny_del, Path.GetDirectoryName(ZdrojovySoubor), , , TiffCompressOption.None)
+                    Me.log = md.ZapsatBezRekomprese(zmeny_del, False, Path.GetDirectoryName(ZdrojovySoubor), , TiffCompressOption.None)
             End Select
             'relese resources
             DataGridView1.DataSource = ""

@@ -621,7 +621,7 @@ Public Class ExportImportWizard
             Try
                 MD = New EXIFeditor.Metadata(fotka)
                 MD.ReadAllMetadata()
-                MD_hash = MD.MD_hash
+                MD_hash = MD.y
                 ' The counters are reset for each photo, so each result node shows only that
                 ' photo's counts.
                 citac_OK = 0
@@ -681,7 +681,7 @@ Public Class ExportImportWizard
                     ' and gets no node in the result tree.
                     Try
                         MD.ReadAllMetadata()
-                        MD_hash = MD.MD_hash
+                        MD_hash = MD.y
                         With xmlWriter
                             .WriteStartElement("file")
                             .WriteAttributeString("filename", fotka)

@@ -36,19 +36,19 @@ Partial Public Class Form1
         EditInTableToolStripMenuItem.Enabled = Not filelist.Items.Count = 0
     End Sub
 
-    Private Sub ToolStripButton9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton9.Click, RemoveToolStripMenuItem1.Click
         ClearFileList(False)
         SeznamFotekUpdate()
     End Sub
 
-    Private Sub ToolStripButton10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton10.Click, RemoveALLFromListToolStripMenuItem.Click
         ClearFileList(True)
         SeznamFotekUpdate()
 
 
     End Sub
 
-    Private Sub ToolStripButton13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UndoToolStripMenuItem.Click, ToolStripButton13.Click
         funkce.SeznamZmen.Clear()
         ZobrazitZmeny()
         Zmeny()
@@ -56,7 +56,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub ToolStripButton12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommitChangesToolStripMenuItem.Click, Commit_btn.Click
         SaveChanges()
 
 
@@ -190,23 +190,23 @@ Partial Public Class Form1
         ' The current file is reloaded so the editor shows the values now on disk.
         NacteniDat(funkce.GetCurrentFileName)
     End Sub
-    Private Sub ToolStripButton9_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton9_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButton9.Click
         ClearFileList(False)
         SeznamFotekUpdate()
 
     End Sub
 
-    Private Sub ToolStripButton5_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton5_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles OpenToolStripMenuItem.Click, ToolStripButton5.Click
         OtevritSoubor("")
         SeznamFotekUpdate()
     End Sub
 
-    Private Sub ShowInApplicationToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ShowInApplicationToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ShowInApplicationToolStripMenuItem.Click
         TabControl1.SelectedTab = tab_browser
         wb.Navigate(GetPosition)
     End Sub
 
-    Private Sub ShowInBrowserToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ShowInBrowserToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ShowInBrowserToolStripMenuItem.Click
         System.Diagnostics.Process.Start(GetPosition)
     End Sub
 
@@ -255,7 +255,7 @@ Partial Public Class Form1
 
     End Function
 
-    Private Sub FindInGoogleEarthToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FindInGoogleEarthToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FindInGoogleEarthToolStripMenuItem.Click
         Dim GE As New GoogleEarth
         Dim currentGPSinfo As New Metadata.GPS
         Dim kmlFile As String = ""
@@ -272,17 +272,17 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub ToolStripSplitButton5_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripSplitButton5_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripSplitButton5.ButtonClick
         TabControl1.SelectedTab = tab_browser
         wb.Navigate(GetPosition)
 
     End Sub
 
-    Private Sub OptionsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OptionsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptionsToolStripMenuItem1.Click
         funkce.Options()
     End Sub
 
-    Private Sub AboutToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AboutToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem1.Click
         SysInfo()
     End Sub
 
@@ -309,7 +309,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub nahled_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub nahled_Click(sender As System.Object, e As System.EventArgs) Handles nahled.Click
         If filelist.Items.Count = 0 Then
             TabControl1.SelectedTab = tab_browser
             wb.Navigate(My.Settings.ProductHomePageNoMenu)
@@ -319,7 +319,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub ExportimportToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ExportimportToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ExportimportToolStripMenuItem.Click
         EIDialog()
     End Sub
 
@@ -331,11 +331,11 @@ Partial Public Class Form1
         RemoveTag()
     End Sub
 
-    Private Sub ExportToGoogleKMLToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ExportToGoogleKMLToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ExportToGoogleKMLToolStripMenuItem.Click
         ExportGPS()
     End Sub
 
-    Private Sub ImportToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ImportToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ImportToolStripMenuItem.Click
         ImportGPS()
     End Sub
 
@@ -470,8 +470,8 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub af_btn_Click(sender As System.Object, e As System.EventArgs)
-        OpenAdvancedFeaturesMethod()
+    Private Sub af_btn_Click(sender As System.Object, e As System.EventArgs) Handles af_btn.Click
+        OpenAdvancedFeatures()
     End Sub
 
     ''' <summary>
@@ -484,17 +484,17 @@ Partial Public Class Form1
         Select Case MyControlsCombobox.EditMode
 
             Case (OvladaciPrvky.EditovaciMod.DatumEdit)
-                tmp = funkce.editControl_dtp
+                tmp = MyControlsCombobox.EditControl
 
-            Case (OvladaciPrvky.EditovaciMod.TextEdit, _
+            Case OvladaciPrvky.EditovaciMod.TextEdit, _
                 OvladaciPrvky.EditovaciMod.RationalEdit, _
                 OvladaciPrvky.EditovaciMod.GPSedit, _
-                OvladaciPrvky.EditovaciMod.CommentEdit)
+                OvladaciPrvky.EditovaciMod.CommentEdit
 
-                tmp = funkce.editControl_tb
+                tmp = MyControlsCombobox.EditControl
 
             Case (OvladaciPrvky.EditovaciMod.ByteEdit)
-                tmp = funkce.editControl_btn
+                tmp = MyControlsCombobox.EditControl
 
         End Select
 
@@ -502,7 +502,145 @@ Partial Public Class Form1
 
     End Function
 
-    Private Sub ToolStripButton11_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub OpenAdvancedFeatures()
+        Dim af_frm As New OpenAdvancedFeatures
+
+        If GroupedComboBox1.SelectedItem Is Nothing Then Exit Sub
+
+        Dim indexZmen As Integer
+        Dim lbi As ItemData = Nothing
+        lbi = CType(GroupedComboBox1.SelectedItem, ItemData)
+        Dim mdr As Metadata.MD_row
+        Dim pz As EXIFeditor.PopisZmen
+        ' mdr_new is assigned back to lbi.METAROW below, so the list item holds the row with
+        ' the new mask.
+        Dim mdr_new As Metadata.MD_row = lbi.METAROW
+
+        pz = Nothing
+        indexZmen = 0
+        mdr = CType(GroupedComboBox1.SelectedItem, ItemData).METAROW
+
+        Try
+            With af_frm
+                .Maska = mdr.AdvancedFeatures 'ulozi si stavajici DataHexString
+                Select Case MyControlsCombobox.EditMode
+                    Case OvladaciPrvky.EditovaciMod.DatumEdit
+                        .Mode = Global.EXIFeditor.OpenAdvancedFeatures.Rezimy.Datum
+                        .Hodnota = DirectCast(MyControlsCombobox.EditControl, edit_date).Value.ToString("yyyy:MM:dd HH:mm:ss") 'ulozi si puvodni hodnotu toho data neniho datumu
+                    Case OvladaciPrvky.EditovaciMod.TextEdit
+                        .Mode = Global.EXIFeditor.OpenAdvancedFeatures.Rezimy.Text
+                        .Hodnota = DirectCast(MyControlsCombobox.EditControl, edit_tb).Value
+                End Select
+
+                If .ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                    mdr_new.AdvancedFeatures = af_frm.Hodnota   'ulozi zmeneny advanced features data
+
+                    lbi.METAROW = mdr_new
+                    GroupedComboBox1.SelectedItem = lbi 'updatuje vybranu polozku v ListBoxu v sekci EXIF
+
+                    If My.Settings.AdvancedMode = True Then
+
+                        ' Old and new value are both the current Value, so this change carries
+                        ' only the new AdvancedFeatures mask.
+                        pz = New EXIFeditor.PopisZmen(mdr_new.Tag, _
+                                                    mdr_new.TagClass & "." & mdr_new.Name, _
+                                                    mdr_new.Type, _
+                                                    mdr_new.Value, _
+                                                    mdr_new.Value, _
+                                                    mdr_new.AdvancedFeatures)
+
+
+                        ' TagVSeznamuZmen returns -1 when the tag is not queued, so the queue
+                        ' holds at most one entry per tag.
+                        indexZmen = funkce.TagVSeznamuZmen(mdr_new.Tag)
+
+                        If indexZmen = -1 Then
+                            'Tag neni ve seznamu zmen, tzn. nebyl nikdy zmenen, prida se do listu
+                            funkce.SeznamZmen.Add(pz)
+                        Else
+                            'Tag je ve seznamu, takze se prepise jeho hodnota
+                            funkce.SeznamZmen.Item(indexZmen) = pz
+                        End If
+
+                        'zobrazeni zmen
+                        Me.ZobrazitZmeny()
+                        Me.Zmeny()
+                    Else
+                        ' Outside advanced mode the change is written to the files at once
+                        ' instead of waiting in the queue.
+                        SaveChanges()
+                    End If
+
+                    ' With a mask applied, the edit control is disabled and the indicator icon
+                    ' is shown.
+                    AdvFeatures_RefreshDesign(True) 'always go to advanced mode, when AF is OK
+
+                End If
+
+            End With
+
+        Catch ex As Exception
+        End Try
+
+    End Sub
+
+    Private Sub AdvFeatures_RefreshDesign(ByVal AF_is_ON As Boolean)
+
+        'handle advanced features icons, when specific tag is selected, ON or OFF
+        Dim c As Control = Me.GetActualControl
+
+        ' GetActualControl returns Nothing for edit modes it does not list, so the null check
+        ' is needed.
+        If Not c Is Nothing Then Me.GetActualControl.Enabled = Not AF_is_ON
+
+        Me.PictureBox2.Visible = AF_is_ON
+
+    End Sub
+
+#Region "Importovani Tagu z jinych fotek"
+    Private Sub ImportEXIF()
+
+        Dim frm As New ImportExifTagu
+        Dim SourceFiles As New ArrayList
+        Dim Tagy_array As Hashtable = New Hashtable
+        Dim pz As EXIFeditor.PopisZmen = Nothing
+
+        For Each i As ComboboxItem_ex In filelist.Items
+            SourceFiles.Add(i.Hodnota)
+        Next
+
+        With frm
+            .SelectedExifFilename = funkce.GetCurrentFileName
+            .ExifFiles = SourceFiles
+            .ShowDialog(Me)
+
+            'Data do listu Zmen 
+            Tagy_array = .SelectedTags
+        End With
+
+
+        ' Each imported tag is appended with no old value, so the Changes dialog shows it as
+        ' an addition. Unlike Add2PopisZmen, these entries are appended without checking
+        ' whether the tag is already queued. If the dialog returns no tags, nothing is queued.
+        For Each md_row As Metadata.MD_row In Tagy_array.Values
+            pz = New EXIFeditor.PopisZmen(md_row.Tag, _
+                                            md_row.Name, _
+                                            md_row.Type, _
+                                            Nothing, _
+                                            md_row.Value, _
+                                            md_row.AdvancedFeatures)
+            funkce.SeznamZmen.Add(pz)
+            pz = Nothing
+        Next
+
+        'refresh IU
+        Me.ZobrazitZmeny()
+        Me.Zmeny()
+
+    End Sub
+#End Region
+
+    Private Sub ToolStripButton11_Click(sender As System.Object, e As System.EventArgs) Handles OpenChangesBtn.Click, OpenToolStripMenuItem1.Click
         If filelist.Items.Count = 0 Then Exit Sub
         Dim frm As New Changes
         Dim popis As PopisZmen
@@ -545,7 +683,7 @@ Partial Public Class Form1
         End With
     End Sub
 
-    Private Sub Add2QueueBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Add2QueueBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Add2QueueBtn.Click
         ' Advanced mode only queues the change. Otherwise the change is queued and written to all
         ' files at once.
         If My.Settings.AdvancedMode = True Then
@@ -557,13 +695,13 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub CreditsToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub CreditsToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CreditsToolStripMenuItem.Click
         Dim crd As New Credits
 
         crd.ShowDialog()
     End Sub
 
-    Private Sub ToolStripMenuItem4_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripMenuItem4_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem4.Click
         Dim w As New RemoveTagsWizard
 
         w.Rezim = RemoveTagsWizard.MujRezim.RemoveMetadata
@@ -571,7 +709,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub ToolStripMenuItem6_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripMenuItem6_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem6.Click
         Dim w As New RemoveTagsWizard
 
         w.Rezim = RemoveTagsWizard.MujRezim.ExportThumbs
@@ -579,7 +717,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub ToolStripMenuItem7_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripMenuItem7_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem7.Click
         CopyMetadataBetween2Photos()
     End Sub
 
@@ -589,7 +727,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub ToolStripMenuItem8_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripMenuItem8_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem8.Click
         GPSwrite()
     End Sub
 
@@ -599,7 +737,7 @@ Partial Public Class Form1
         frm.Show()
     End Sub
 
-    Private Sub queue_list_xp_SelectedIndexChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub queue_list_xp_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles queue_list_xp.SelectedIndexChanged
         Dim i As Integer = 0
 
         Try
@@ -616,42 +754,42 @@ Partial Public Class Form1
         RemoveToolStripMenuItem2.Enabled = filelist.Items.Count > 0 And queue_list_xp.SelectedItems.Count = 1
     End Sub
 
-    Private Sub ExitToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ExitToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ExitToolStripMenuItem.Click
         Me.Close()
     End Sub
 
-    Private Sub WebSiteToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub WebSiteToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles WebSiteToolStripMenuItem.Click
         TabControl1.SelectedTab = tab_browser
         wb.Navigate(My.Settings.Homepage)
     End Sub
 
-    Private Sub SupportForumToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub SupportForumToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles SupportForumToolStripMenuItem.Click
         TabControl1.SelectedTab = tab_browser
         wb.Navigate(My.Settings.SupportForum)
     End Sub
 
-    Private Sub ToolStripButton3_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripButton3_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton3.Click
         wb.GoBack()
     End Sub
 
-    Private Sub ToolStripButton4_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripButton4_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton4.Click
         wb.GoForward()
     End Sub
 
-    Private Sub ToolStripButton7_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripButton7_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton7.Click
         wb.Stop()
     End Sub
 
-    Private Sub ToolStripButton6_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripButton6_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton6.Click
         wb.Refresh()
     End Sub
 
-    Private Sub ToolStripButton14_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripButton14_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton14.Click
         If nahled.Image Is Nothing Then Exit Sub
         VelkyNahled()
     End Sub
 
-    Private Sub ToolStripButton15_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripButton15_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton15.Click
         If nahled.Image Is Nothing Then Exit Sub
         Cursor.Current = Cursors.WaitCursor
         With nahled
@@ -664,7 +802,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub ToolStripButton16_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripButton16_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton16.Click
         If nahled.Image Is Nothing Then Exit Sub
         Cursor.Current = Cursors.WaitCursor
         With nahled
@@ -676,7 +814,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub ToolStripButton18_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripButton18_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton18.Click
         ' Actual-size mode: the panel scrolls and left-drag panning is enabled in
         ' nahled_MouseMove.
         preview_panel.AutoScroll = True
@@ -686,7 +824,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub ToolStripButton17_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripButton17_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton17.Click
         preview_panel.AutoScroll = False
         nahled.Dock = DockStyle.Fill
         nahled.SizeMode = PictureBoxSizeMode.Zoom
@@ -694,7 +832,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub nahled_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub nahled_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles nahled.MouseMove
         If e.Button = MouseButtons.Left And PovolitPosunNahledu Then
             Dim deltaX As Integer = m_PanStartPoint.X - e.X
             Dim deltaY As Integer = m_PanStartPoint.Y - e.Y
@@ -705,7 +843,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub ToolStripButton8_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripButton8_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton8.Click
         Dim sf As New SaveFileDialog
         Dim zprava As String
         Dim rtv As TreeNode
@@ -760,7 +898,7 @@ Partial Public Class Form1
         Return tmpstring
     End Function
 
-    Private Sub ToolStripButton11_Click_1(sender As System.Object, e As System.EventArgs)
+    Private Sub ToolStripButton11_Click_1(sender As System.Object, e As System.EventArgs) Handles ToolStripButton11.Click
         With Expando3
             ' Any height other than exactly 390 is treated as collapsed, and the panel expands.
             If .Size.Height = 390 Then

@@ -6,8 +6,6 @@ Imports System.Xml.Serialization
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private MData As Hashtable
-
     ''' <summary>
     ''' Values are the EXIF/TIFF field type codes, so they must not be renumbered.
     ''' </summary>
@@ -25,10 +23,6 @@ Partial Public Class Form1
 
     'Quick FINDER
     Private quick_finder As quick_finder
-    ''' <summary>
-    ''' True while a non-empty text filter is set; only ZmenaFiltru assigns it.
-    ''' </summary>
-    Private FilterON As Boolean
 
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents filelist As GroupedComboBox
@@ -49,7 +43,7 @@ Partial Public Class Form1
 
 #Region "Toolstrip and Menu Commands"
 
-    Private Sub LoadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub LoadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadToolStripMenuItem.Click
         ' Confirmation is asked only when the queue already holds changes; an empty queue is
         ' replaced without a prompt.
         If funkce.SeznamZmen.Count > 0 Then
@@ -99,7 +93,7 @@ Partial Public Class Form1
         Next
     End Sub
 
-    Private Sub SaveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveToolStripMenuItem.Click
         Dim chg As String = funkce.SaveChangesToFile(funkce.SeznamZmen)
         ' The status bar changes only when SaveChangesToFile returns a non-empty string, which is
         ' appended to message 13.
@@ -107,7 +101,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub RemoveToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RemoveToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoveToolStripMenuItem2.Click
         ' Only a single selected row is handled; with no selection or several, nothing is removed.
         If queue_list_xp.SelectedItems.Count <> 1 Then Exit Sub
 
@@ -116,7 +110,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub HelpToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HelpToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpToolStripMenuItem.Click
         ShowHelp()
     End Sub
 
@@ -126,7 +120,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub AdvancedModeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AdvancedModeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AdvancedModeToolStripMenuItem.Click
         ' The setting is toggled and saved before ChangeMode runs, because ChangeMode reads
         ' My.Settings.AdvancedMode and not its parameter.
         My.Settings.AdvancedMode = Not My.Settings.AdvancedMode
@@ -167,22 +161,22 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub DonateToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DonateToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DonateToolStripMenuItem.Click
         TabControl1.SelectedTab = tab_browser
         wb.Navigate(funkce.GetWorkdir & "\" & My.Settings.DonatePage)
 
     End Sub
 
-    Private Sub ToolStripButton12_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton12_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles print_info_btn.Click
         wb.ShowPrintDialog()
     End Sub
 
-    Private Sub ExportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportToolStripMenuItem.Click
         EIDialog()
 
     End Sub
 
-    Private Sub ShowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowToolStripMenuItem.Click
         If filelist.SelectedItem Is Nothing Then Exit Sub
 
         InfoView()
@@ -232,7 +226,7 @@ Partial Public Class Form1
     ''' Vstupní funkce - textový filtr
     ''' </summary>
     ''' <param name="TextFiltru">Textový filtr</param>
-    Private Sub ZmenaFiltru(ByVal TextFiltru As String)
+    Friend Sub ZmenaFiltru(ByVal TextFiltru As String)
         ' TextFiltru must not be Nothing, because Equals is called on it; an empty string turns
         ' the filter off.
         FilterON = Not TextFiltru.Equals("")
@@ -271,16 +265,26 @@ Partial Public Class Form1
                 File.Copy(My.Settings.MEupdaterPathLatest, My.Settings.MEupdaterPath, True)
             End If
 
-            TabControl1.SelectedTab = tab_browser
-            ' If the copy throws, this navigation is skipped and only the message box appears.
-            wb.Navigate(My.Settings.NewVersionURL)
+            ' The server answers the newest version number, e.g. "3.1.0.0"; an empty answer
+            ' (already reported by CheckVersion) ends the check.
+            msg = funkce.CheckVersion()
+            If msg = "" Then Exit Sub
+
+            If funkce.OnlineVerzeJeNovejsi(msg) Then
+                ' The updater replaces the program's files, so this window closes after starting it.
+                Process.Start(My.Settings.MEupdaterPath)
+                Me.Close()
+            Else
+                Zprava = New VersionIsCurrent
+                Zprava.Show()
+            End If
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
-    Private Sub FullQPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FullQPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FullQPreview.Click
         My.Settings.ShowFullPictureInPreview = Not My.Settings.ShowFullPictureInPreview
         My.Settings.Save()
 
@@ -293,7 +297,7 @@ Partial Public Class Form1
         End If
 
         'znovu zobraz nahled
-        ZobrazeniNahledu(funkce.GetCurrentFileName)
+        NacteniDat(funkce.GetCurrentFileName)
 
     End Sub
 

@@ -82,7 +82,7 @@ Partial Public Class Form1
         Dim stream As System.IO.Stream = Nothing
 
 
-        Dim mdrowext As ListBoxItem_ext = Nothing
+        Dim mdrowext As ItemData = Nothing
 
 
         ' An empty path returns before MData is cleared, so the previous file's tags stay in
@@ -91,7 +91,7 @@ Partial Public Class Form1
         Me.MData.Clear()
 
         Cursor.Current = Cursors.WaitCursor
-        Me.ComboBox1.DisplayMember = "text"
+        Me.GroupedComboBox1.DisplayMember = "text"
         StatusBar.Text = MDXML.Get_MessagesByID(67)
         My.Application.DoEvents()
 
@@ -101,7 +101,7 @@ Partial Public Class Form1
         ' the preview still shows the previous image.
         Dim ImageMetadata As New EXIFeditor.Metadata(s, MDXML.GetMetadataDatatable)
         ImageMetadata.ReadAllMetadata()
-        Me.MData = ImageMetadata.Data
+        Me.MData = ImageMetadata.y
 
 
         Try
@@ -149,17 +149,16 @@ Partial Public Class Form1
         ZobrazeniTaguVComboboxu()
         ' Sorting is switched on after filling, so the items are reordered alphabetically by their
         ' display text.
-        ComboBox1.Sorted = True
+        GroupedComboBox1.Sorted = True
 
         Cursor.Current = Cursors.WaitCursor
-        ComboBox1.Focus()
+        GroupedComboBox1.Focus()
         FullQPreview.Visible = My.Settings.ShowFullPictureInPreview
 
 
         ' penize is True whenever a current file name exists.
         penize = Not funkce.GetCurrentFileName().Equals("")
         info_btn.Enabled = penize
-        ToolStripButton1.Enabled = penize
         ExportimportToolStripMenuItem.Enabled = Not penize
         If nahled.Image Is Nothing Then
             StatusBar.Text = MDXML.Get_MessagesByID(6)
@@ -169,9 +168,9 @@ Partial Public Class Form1
     End Sub
     Private Sub ZobrazeniTaguVComboboxu()
 
-        Dim lboxitem As ListBoxItem_ext = Nothing
+        Dim lboxitem As ItemData = Nothing
         Dim o As EXIFeditor.Metadata.MD_row
-        ComboBox1.Items.Clear()
+        GroupedComboBox1.Items.Clear()
 
         For Each o In Me.MData.Values
 
@@ -180,32 +179,32 @@ Partial Public Class Form1
             If FilterON Then
                 If o.Name.ToLower.Contains(quick_finder.Filtr.ToLower) Or o.TagClass.ToLower.Contains(quick_finder.Filtr.ToLower) Then
 
-                    lboxitem = New ListBoxItem_ext(o)
-                    Me.ComboBox1.Items.Add(lboxitem)
+                    lboxitem = New ItemData(o)
+                    Me.GroupedComboBox1.Items.Add(lboxitem)
 
                 End If
             Else
 
-                lboxitem = New ListBoxItem_ext(o)
-                Me.ComboBox1.Items.Add(lboxitem)
+                lboxitem = New ItemData(o)
+                Me.GroupedComboBox1.Items.Add(lboxitem)
             End If
 
 
         Next
         ' Both messages receive the number of items actually shown, after filtering.
         If FilterON Then
-            StatusBar.Text = String.Format(MDXML.Get_MessagesByID(177), ComboBox1.Items.Count)
+            StatusBar.Text = String.Format(MDXML.Get_MessagesByID(177), GroupedComboBox1.Items.Count)
         Else
-            StatusBar.Text = String.Format(MDXML.Get_MessagesByID(178), ComboBox1.Items.Count)
+            StatusBar.Text = String.Format(MDXML.Get_MessagesByID(178), GroupedComboBox1.Items.Count)
         End If
 
 
     End Sub
 
     Private Sub PovolitPrvky(ByVal en As Boolean)
-        ComboBox1.Enabled = en
-        Me.AddANewToolStripMenuItem.Enabled = en
-        Me.RemoveToolStripMenuItem.Enabled = en
+        GroupedComboBox1.Enabled = en
+        Me.AddANewTagToolStripMenuItem.Enabled = en
+        Me.RemoveTagToolStripMenuItem.Enabled = en
         ' The GPS actions depend only on whether MData holds GPS tags, not on the en argument.
         Dim gps As Boolean = EXIFeditor.Metadata.ContainsGPS(Me.MData)
         ExportToGoogleKMLToolStripMenuItem.Enabled = gps
@@ -267,7 +266,7 @@ Partial Public Class Form1
         Dim SFD As New SaveFileDialog
         Dim soubor As System.IO.StreamWriter
         With SFD
-            .Filter = Me.MDXML.Get_MessagesByID(7)
+            .Filter = MDXML.Get_MessagesByID(7)
             .OverwritePrompt = True
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
 
@@ -358,7 +357,7 @@ Partial Public Class Form1
         Dim EXIF_Hash As New Hashtable
         Try
             exm.ReadAllMetadata()
-            EXIF_Hash = exm.Data
+            EXIF_Hash = exm.y
             With xmltw
 
                 .WriteStartElement("file")
@@ -466,7 +465,7 @@ Partial Public Class Form1
         Dim TagNew As NewExifTag
         Dim rowSeznamZmen As EXIFeditor.PopisZmen = Nothing
         Dim find_index As Integer = 0
-        Dim ComboIndex As Integer = ComboBox1.SelectedIndex
+        Dim ComboIndex As Integer = GroupedComboBox1.SelectedIndex
 
         Cursor.Current = Cursors.WaitCursor
         TagNew = New NewExifTag
@@ -491,7 +490,7 @@ Partial Public Class Form1
             Zmeny()
             ' The combo selection from before the dialog is restored after the change lists are
             ' redrawn.
-            ComboBox1.SelectedIndex = ComboIndex
+            GroupedComboBox1.SelectedIndex = ComboIndex
 
             StatusBar.Text = MDXML.Get_MessagesByID(4)
         End If
@@ -508,14 +507,13 @@ Partial Public Class Form1
         UndoToolStripMenuItem.Enabled = (SeznamZmen.Count > 0)
         UndoToolStripMenuItem.Enabled = (SeznamZmen.Count > 0)
         ToolStripButton13.Enabled = SeznamZmen.Count > 0
-        ToolStripButton1.Enabled = filelist.Items.Count > 0
         info_btn.Enabled = filelist.Items.Count > 0
         ExportimportToolStripMenuItem.Enabled = filelist.Items.Count > 0
-        ToolStripSplitButton1.Enabled = filelist.Items.Count > 0
+        ToolStripDropDownButton1.Enabled = filelist.Items.Count > 0
         af_btn.Enabled = filelist.Items.Count > 0
         ToolStripSplitButton5.Enabled = filelist.Items.Count > 0
-        AddANewToolStripMenuItem.Enabled = filelist.Items.Count > 0
-        RemoveToolStripMenuItem.Enabled = filelist.Items.Count > 0
+        AddANewTagToolStripMenuItem.Enabled = filelist.Items.Count > 0
+        RemoveTagToolStripMenuItem.Enabled = filelist.Items.Count > 0
 
         Label7.Text = String.Format(MDXML.Get_MessagesByID(66), SeznamZmen.Count)
         OpenToolStripMenuItem1.Enabled = filelist.Items.Count > 0
@@ -532,9 +530,9 @@ Partial Public Class Form1
     End Sub
     Private Sub RemoveTag()
         Dim RowToAdd As EXIFeditor.Metadata.MD_row 'Data ktera se maji pridat
-        If ComboBox1.SelectedItem Is Nothing Then Exit Sub
+        If GroupedComboBox1.SelectedItem Is Nothing Then Exit Sub
         Try
-            RowToAdd = CType(ComboBox1.SelectedItem, ListBoxItem_ext).METAROW
+            RowToAdd = CType(GroupedComboBox1.SelectedItem, ItemData).METAROW
             Dim rowSeznamZmen As EXIFeditor.PopisZmen
             rowSeznamZmen = New EXIFeditor.PopisZmen(RowToAdd.Tag, RowToAdd.TagClass & "." & RowToAdd.Name, RowToAdd.Type, RowToAdd.Value, Nothing, Nothing)
             ' Removals are always appended, without the duplicate check that AddTag performs.
@@ -610,7 +608,7 @@ Partial Public Class Form1
                     funkce.SeznamZmen.Clear()
                 End If
             End If
-            ComboBox1.Items.Clear()
+            GroupedComboBox1.Items.Clear()
 
             ' The preview falls back to the application logo once the list is changed.
             Me.nahled.Image = My.Resources.me_logo_final2

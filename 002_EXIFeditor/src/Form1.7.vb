@@ -14,7 +14,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' The form starts in TextEdit mode.
     ''' </summary>
-    Dim editMode As EditovaciMod = EditovaciMod.TextEdit
+    Dim editMode As OvladaciPrvky.EditovaciMod = OvladaciPrvky.EditovaciMod.TextEdit
     ''' <summary>
     ''' New Point starts at (0, 0).
     ''' </summary>
@@ -36,6 +36,7 @@ Partial Public Class Form1
     ''' </summary>
     Dim RunWizard As Boolean = False
     ''' <summary>
+    ''' True while a non-empty text filter is set; only ZmenaFiltru assigns it.
     ''' This starts as False.
     ''' </summary>
     Private FilterON As Boolean = False

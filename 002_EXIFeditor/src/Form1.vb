@@ -26,6 +26,7 @@ Partial Public Class Form1
     Friend WithEvents ToolStripMenuItem15 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents EditInTableToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents EditInTableToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Private MyControlsCombobox As New OvladaciPrvky       'the edit control shown for the selected tag
 
     ''' <summary>
     ''' Takes one path or several joined by ";". It only exits early when there is no ";" and the
@@ -291,18 +292,5 @@ Partial Public Class Form1
 
         Return NewValue
     End Function
-
-    Private Sub Form1_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs)
-        ' Runs before settings are saved. Errors while saving are swallowed so closing is never
-        ' blocked.
-        CleanUp()
-        Try
-            My.Settings.MainWindowLocation = Location
-            My.Settings.MainWindowSize = Me.Size
-            My.Settings.Save()
-        Catch ex As Exception
-
-        End Try
-    End Sub
 
 End Class

@@ -486,7 +486,7 @@ Partial Public Class geotagger
         Try
             ' One script block per track, concatenated. If reading the tracks fails, whatever was
             ' built so far is returned.
-            For Each track As GPXUtilClass.GPXTrack In gpxclass.GetTracks(GPXfilenameSelected).Values
+            For Each track As GPXUtilClass.GPXTrack In gpxclass.GPXTracks(GPXfilenameSelected).Values
                 LinkyList &= GetTrackInJS(track, FullDetail)
             Next
         Catch ex As Exception

@@ -8,7 +8,7 @@ Public Class NewExifTag
     Private editLocation As Point       'pozice zobrazení editovacích prvkù
     Private editSize As Size           'velikost editovacích prvkù
     Dim AktualniFiltr As String         'filtr tagù
-    Private MyControlsNewTag As OvladaciPrvky       'objekt ovládacích prvkù editaèního okna
+    Private MyControlsNewTag As New OvladaciPrvky       'objekt ovládacích prvkù editaèního okna
 
     ''' <summary> vrací nový tag. Pokud je nový tag Nothing, pak zrušena editace levého dolního okna v ovládacích prvcích </summary>
     Public Property AddNewTag() As EXIFeditor.Metadata.MD_row

@@ -154,7 +154,7 @@ Public Class RenamePatternClass
                     '' nactu radek
                     '' pokud jej nemam tak nahradim nazev promenne prazdnou hodnotou
                     MDP = EXIFeditor.Metadata.GetStringValue(
-                    CType(md.Item(MDkey), EXIFeditor.Metadata.MD_row))
+                    CType(md.y(MDkey), EXIFeditor.Metadata.MD_row))
                     If MDP Is Nothing Then
                         retVal = retVal.Replace(par, "")
                     Else

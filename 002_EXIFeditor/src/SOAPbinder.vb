@@ -15,10 +15,10 @@ Public Class SOAPbinder
         Select Case myAssemblyName
 
             Case "EXIFeditor"
-                Return System.Type.GetType("EXIFeditor.EXIFeditor.PopisZmen_v2")
+                Return System.Type.GetType("EXIFeditor.PopisZmen_v2")
 
             Case "MetaEditor"
-                Return System.Type.GetType("EXIFeditor.EXIFeditor.PopisZmen")
+                Return System.Type.GetType("EXIFeditor.PopisZmen")
 
             Case Else
                 Return System.Type.GetType(String.Format("{0}, {1}", typeName, assemblyName))

@@ -44,7 +44,7 @@ Public Class flickr_upload
 
         Try
 
-            MetadataDT = funkce.MDXML.GetMetadataPrintableDatatable
+            MetadataDT = funkce.MDXML.Get_Metadata_Printable_Datatable
             With FlatComboBox1
                 ' ID is the value saved to settings; the TagFullName text is what UpdateColumn
                 ' passes to BezClass.

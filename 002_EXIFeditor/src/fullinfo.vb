@@ -37,7 +37,7 @@ Public Class fullinfo
         ' Cell 3 holds the tag name, so the key is "class.name". FindString returns -1 when no
         ' entry starts with it, which clears the combo selection.
         S2 = s.Text & "." & s.SubItems(3).Text
-        basicWindow.ComboBox1.SelectedIndex = basicWindow.ComboBox1.FindString(S2)
+        basicWindow.GroupedComboBox1.SelectedIndex = basicWindow.GroupedComboBox1.FindString(S2)
     End Sub
 
     Private Function MakeList(ByVal OnlySelected As Boolean) As String
@@ -68,12 +68,12 @@ Public Class fullinfo
     ' Copy all to the clipboard
     Private Sub AllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AllToolStripMenuItem.Click
         Clipboard.SetText(MakeList(False))
-        Form1.StatusBarPanel1.Text = EXIFeditor.Messages.GetMsg(55, "")
+        Form1.StatusBar.Text = MDXML.Get_MessagesByID(55, "")
     End Sub
 
     Private Sub SelectedToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectedToolStripMenuItem.Click
         Clipboard.SetText(MakeList(True))
-        Form1.StatusBarPanel1.Text = EXIFeditor.Messages.GetMsg(55, "")
+        Form1.StatusBar.Text = MDXML.Get_MessagesByID(55, "")
     End Sub
 
     Private Sub ExportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportToolStripMenuItem.Click
@@ -93,7 +93,7 @@ Public Class fullinfo
 
         Dim SFD As New SaveFileDialog
         With SFD
-            .Filter = EXIFeditor.Messages.GetMsg(56, "")
+            .Filter = MDXML.Get_MessagesByID(56, "")
             .AddExtension = True
             .OverwritePrompt = True
             If Not (.ShowDialog = DialogResult.OK) Then
@@ -180,7 +180,7 @@ Public Class fullinfo
 
             End Select
 
-            Form1.StatusBarPanel1.Text = String.Format(EXIFeditor.Messages.GetMsg(57, ""), .FileName)
+            Form1.StatusBar.Text = String.Format(MDXML.Get_MessagesByID(57, ""), .FileName)
 
         End With
 
@@ -189,12 +189,12 @@ Public Class fullinfo
 
     Private Sub AllToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AllToolStripMenuItem1.Click
         Clipboard.SetText(MakeList(False))
-        Form1.StatusBarPanel1.Text = EXIFeditor.Messages.GetMsg(55, "")
+        Form1.StatusBar.Text = MDXML.Get_MessagesByID(55, "")
     End Sub
 
     Private Sub SelectedOnlyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectedOnlyToolStripMenuItem.Click
         Clipboard.SetText(MakeList(True))
-        Form1.StatusBarPanel1.Text = EXIFeditor.Messages.GetMsg(55, "")
+        Form1.StatusBar.Text = MDXML.Get_MessagesByID(55, "")
 
     End Sub
 
@@ -268,7 +268,7 @@ Public Class fullinfo
                 LI.SubItems.Add(EXIFeditor.Metadata.GetStringValue(MR))
                 LI.SubItems.Add(MR.Description)
             Next
-            status.Text = String.Format(EXIFeditor.Messages.GetMsg(58, ""), ListView1.Items.Count)
+            status.Text = String.Format(MDXML.Get_MessagesByID(58, ""), ListView1.Items.Count)
         Catch ex As Exception
             status.Text = ex.Message
         End Try

@@ -174,6 +174,7 @@ Partial Public Class geotagger
 
         Dim PhInfo As PhotoInfo = Nothing
         Dim value As Coordinate = Nothing
+        Dim gpxSoubor As String = ""
 
         For Each f As GPS_files.filesRow In files_dt.Rows
             ' Each row has its own Try, so one failing row does not stop the others, and count
@@ -182,8 +183,10 @@ Partial Public Class geotagger
                 ' PhotoInfo is a structure, so PhInfo is a copy of the row's value, and changes
                 ' count only after the write-back to f.photoinfo below.
                 PhInfo = f.photoinfo
-                If (gpxclass.IsInInterval(f.filename, PhInfo.Datum)) Then
-                    value = gpxclass.GetCoordsByTime(f.filename, PhInfo.Datum)
+                ' The GPX file whose time span holds the photo's time; "" when none does.
+                gpxSoubor = gpxclass.isInInterval(PhInfo.Datum)
+                If gpxSoubor <> "" Then
+                    value = gpxclass.GetCoordsByTime(gpxSoubor, PhInfo.Datum)
 
                     ' A fix with latitude or longitude exactly 0 is treated as no position, and
                     ' the photo is left unchanged.

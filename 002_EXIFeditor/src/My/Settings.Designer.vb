@@ -1036,6 +1036,53 @@ Namespace My
                 Me("SOAPLastUsedDir") = value
             End Set
         End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("10")>  _
+        Public Property MaxRecentItems() As Integer
+            Get
+                Return CType(Me("MaxRecentItems"),Integer)
+            End Get
+            Set
+                Me("MaxRecentItems") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("<?xml version="&Global.Microsoft.VisualBasic.ChrW(34)&"1.0"&Global.Microsoft.VisualBasic.ChrW(34)&" encoding="&Global.Microsoft.VisualBasic.ChrW(34)&"utf-16"&Global.Microsoft.VisualBasic.ChrW(34)&"?>" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "<ArrayOfString xmlns:xsi="&Global.Microsoft.VisualBasic.ChrW(34)&"http://w"& _
+            "ww.w3.org/2001/XMLSchema-instance"&Global.Microsoft.VisualBasic.ChrW(34)&" xmlns:xsd="&Global.Microsoft.VisualBasic.ChrW(34)&"http://www.w3.org/2001/XMLSchema"&Global.Microsoft.VisualBasic.ChrW(34)&" />")>  _
+        Public Property MyPrefferedTagList() As Global.System.Collections.Specialized.StringCollection
+            Get
+                Return CType(Me("MyPrefferedTagList"),Global.System.Collections.Specialized.StringCollection)
+            End Get
+            Set
+                Me("MyPrefferedTagList") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("<?xml version="&Global.Microsoft.VisualBasic.ChrW(34)&"1.0"&Global.Microsoft.VisualBasic.ChrW(34)&" encoding="&Global.Microsoft.VisualBasic.ChrW(34)&"utf-16"&Global.Microsoft.VisualBasic.ChrW(34)&"?>" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "<ArrayOfString xmlns:xsi="&Global.Microsoft.VisualBasic.ChrW(34)&"http://w"& _
+            "ww.w3.org/2001/XMLSchema-instance"&Global.Microsoft.VisualBasic.ChrW(34)&" xmlns:xsd="&Global.Microsoft.VisualBasic.ChrW(34)&"http://www.w3.org/2001/XMLSchema"&Global.Microsoft.VisualBasic.ChrW(34)&" />")>  _
+        Public Property NewTagHistory() As Global.System.Collections.Specialized.StringCollection
+            Get
+                Return CType(Me("NewTagHistory"),Global.System.Collections.Specialized.StringCollection)
+            End Get
+            Set
+                Me("NewTagHistory") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://www.photo-tools.example/camera_info.php?camera={0}")>  _
+        Public ReadOnly Property URL_Info_about_camera() As String
+            Get
+                Return CType(Me("URL_Info_about_camera"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
