@@ -624,7 +624,7 @@ Partial Public Class Form1
         ' whether the tag is already queued. If the dialog returns no tags, nothing is queued.
         For Each md_row As Metadata.MD_row In Tagy_array.Values
             pz = New EXIFeditor.PopisZmen(md_row.Tag, _
-                                            md_row.Name, _
+                                            md_row.TagClass & "." & md_row.Name, _
                                             md_row.Type, _
                                             Nothing, _
                                             md_row.Value, _
