@@ -160,7 +160,7 @@ Namespace XPExplorerBar
         Protected Overrides Sub OnLayout(levent As LayoutEventArgs)
             MyBase.OnLayout(levent)
             Dim y As Integer = Gap + AutoScrollPosition.Y
-            Dim w As Integer = Math.Max(20, ClientSize.Width - 2 * Gap)
+            Dim w As Integer = Math.Max(20, ClientSize.Width - 2 * Gap - If(VerticalScroll.Visible, SystemInformation.VerticalScrollBarWidth, 0))
             For Each x As Expando In mExpandos
                 If Not x.OwnVisible Then Continue For
                 x.SetBounds(Gap, y, w, x.Height)
