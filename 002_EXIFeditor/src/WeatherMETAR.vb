@@ -67,7 +67,7 @@ Public Class WeatherMETAR
             SS.CalculateSolarTimes(myWeather.Latitude, myWeather.Longitude, myWeather.ObservationTime, sunStart, sunNoon, sunStop)
 
             'ZJISTIT JESTLI JE DEN NEBO TMA
-            If Date.UtcNow > sunStart And Now < sunStop Then
+            If Date.UtcNow > sunStart And Date.UtcNow < sunStop Then
                 'je den
                 Select Case myWeather.Clouds.ToLower
                     Case "clear sky" : myPicture = My.Resources.w_jasno
