@@ -741,7 +741,7 @@ Public Module funkce
                 GetOffsetByTimespan = TimeZone.CurrentTimeZone.GetUtcOffset(GetOffsetForDate)
                 If TimeZone.CurrentTimeZone.IsDaylightSavingTime(GetOffsetForDate) Then suffixDST = ",DST"
                 If GetOffsetByTimespan.TotalHours < 0 Then
-                    ret = String.Format("default [GMT-{0}{1}]", GetOffsetByTimespan.TotalHours, suffixDST)
+                    ret = String.Format("default [GMT-{0}{1}]", Math.Abs(GetOffsetByTimespan.TotalHours), suffixDST)
                 Else
                     ret = String.Format("default [GMT+{0}{1}]", GetOffsetByTimespan.TotalHours, suffixDST)
                 End If
