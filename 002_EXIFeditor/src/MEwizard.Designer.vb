@@ -143,6 +143,9 @@ Partial Class MEwizard
         Me.tree_summary.LineColor = System.Drawing.Color.Gray
         Me.tree_summary.Name = "tree_summary"
         Me.tree_summary.Nodes.AddRange(New System.Windows.Forms.TreeNode() {CType(resources.GetObject("tree_summary.Nodes"), System.Windows.Forms.TreeNode), CType(resources.GetObject("tree_summary.Nodes1"), System.Windows.Forms.TreeNode)})
+        ' Mono's TreeNode deserializer drops Name, which BuildSummary looks the nodes up by
+        Me.tree_summary.Nodes(0).Name = "files_node"
+        Me.tree_summary.Nodes(1).Name = "action_node"
         '
         'ImageList1
         '

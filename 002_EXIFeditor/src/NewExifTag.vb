@@ -4,7 +4,7 @@ Public Class NewExifTag
     Dim tag_base As Integer       'typ taginfo left control (dec/hex)
     Dim NewTag As EXIFeditor.Metadata.MD_row
     Dim spravne_zadani As Boolean   'je pøi validaci kontrolních prvkù nastaveno na true
-    Dim NezobrazujTagy() As String      'pole typù tagù, které se nezobrazují
+    Dim NezobrazujTagy() As String = {}      'pole typù tagù, které se nezobrazují
     Private editLocation As Point       'pozice zobrazení editovacích prvkù
     Private editSize As Size           'velikost editovacích prvkù
     Dim AktualniFiltr As String         'filtr tagù
@@ -69,6 +69,10 @@ Public Class NewExifTag
         ' Decimal matches RadioButton2, which the designer checks. It is set before loading,
         ' because loading can select an item and display its number.
         tag_base = 10
+        ' The value editor goes into the "Value:" row, in the column of the tag list, at the
+        ' editors' own height.
+        editLocation = New Point(GroupedComboBox1.Left, Label3.Top - 3)
+        editSize = New Size(GroupedComboBox1.Width, 30)
 
         LoadTagsFromDB()
 

@@ -233,6 +233,12 @@ Partial Class RemoveTagsWizard
         resources.ApplyResources(Me.tree_summary, "tree_summary")
         Me.tree_summary.Name = "tree_summary"
         Me.tree_summary.Nodes.AddRange(New System.Windows.Forms.TreeNode() {CType(resources.GetObject("tree_summary.Nodes"), System.Windows.Forms.TreeNode), CType(resources.GetObject("tree_summary.Nodes1"), System.Windows.Forms.TreeNode), CType(resources.GetObject("tree_summary.Nodes2"), System.Windows.Forms.TreeNode), CType(resources.GetObject("tree_summary.Nodes3"), System.Windows.Forms.TreeNode), CType(resources.GetObject("tree_summary.Nodes4"), System.Windows.Forms.TreeNode)})
+        ' Mono's TreeNode deserializer drops Name, which the summary looks the nodes up by
+        Me.tree_summary.Nodes(0).Name = "files_node"
+        Me.tree_summary.Nodes(1).Name = "action_node"
+        Me.tree_summary.Nodes(2).Name = "dest_node"
+        Me.tree_summary.Nodes(3).Name = "options_node"
+        Me.tree_summary.Nodes(4).Name = "exceptions_node"
         '
         'wp_summary
         '
