@@ -1,5 +1,4 @@
 Imports System.Runtime.Serialization.Formatters.Soap
-Imports System.Windows.Forms
 Imports EXIFeditor
 
 ''' <summary>The tag database (data\MDXML.xml) as the editor loads it and its callers read it.</summary>
@@ -100,15 +99,11 @@ Public Class DataTests
             File.WriteAllText(fn, Text.Encoding.UTF8.GetString(ms.ToArray).Replace("/MetaEditor%2C", "/EXIFeditor%2C"))
         End Using
         ' the user types the file name and presses Open, then OK on the conversion notice
-        Dim t As New Windows.Forms.Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               Dim f = Windows.Forms.Application.OpenForms.Cast(Of Form).Last
-                               If TypeOf f.ActiveControl Is ComboBox Then f.ActiveControl.Text = fn
-                               CType(f.AcceptButton, Button).PerformClick()
-                           End Sub
-        t.Start()
-        Dim back = funkce.GetChangesFromFile()
-        t.Stop()
+        Dim back As ArrayList
+        Using Dialogs.Watched()
+            Dialogs.Answer(Dialogs.ChooseFile(fn), Dialogs.Press("OK"))
+            back = funkce.GetChangesFromFile()
+        End Using
         Assert.Equal(2, back.Count)
         Dim d = DirectCast(back(0), PopisZmen), m = DirectCast(back(1), PopisZmen)
         Assert.Equal("Date", d.Type)

@@ -6,6 +6,7 @@ Public Class LocalServer
     Implements IDisposable
 
     Private ReadOnly listener As New HttpListener
+    Private closed As Boolean
     Public ReadOnly Property Url As String
     Public Property Body As Byte()
     Public ReadOnly Property Requests As New List(Of String)
@@ -21,7 +22,8 @@ Public Class LocalServer
     End Sub
 
     Private Sub Serve()
-        While listener.IsListening
+        ' Mono's listener still says IsListening once closed
+        While Not closed
             Try
                 Dim ctx = listener.GetContext()
                 Requests.Add(ctx.Request.RawUrl)
@@ -38,6 +40,7 @@ Public Class LocalServer
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        closed = True
         listener.Close()
     End Sub
 End Class

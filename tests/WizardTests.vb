@@ -11,14 +11,6 @@ Imports EXIFeditor
 ''' </summary>
 Public Class WizardTests
 
-    ''' <summary>
-    ''' NewExifTag has a field of type Metadata. Under Mono its class loads only while Metadata has
-    ''' not failed to load yet, and the panorama dialog's reading of a photo makes it fail.
-    ''' </summary>
-    Shared Sub New()
-        Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(GetType(NewExifTag).TypeHandle)
-    End Sub
-
     ''' <summary>Small JPEG photos (a.jpg, b.jpg, ...) of the given sizes in a new temp folder.</summary>
     Private Shared Function Photos(ParamArray sizes As Size()) As String()
         Dim dir = Path.Combine(Path.GetTempPath, Path.GetRandomFileName)
@@ -55,31 +47,6 @@ Public Class WizardTests
             copy.Add(item)
         Next
         Return copy
-    End Function
-
-    ''' <summary>Clicks OK in the next dialog that opens over the form, as the user does.</summary>
-    Private Shared Sub ConfirmNextDialog(owner As Form)
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   Dim ok = If(f Is owner, Nothing, FindOk(f))
-                                   If ok IsNot Nothing Then
-                                       t.Dispose()
-                                       ok.PerformClick()
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-    End Sub
-
-    Private Shared Function FindOk(c As Control) As Button
-        For Each child As Control In c.Controls
-            If TypeOf child Is Button AndAlso child.Text = "OK" AndAlso child.Visible Then Return DirectCast(child, Button)
-            Dim inner = FindOk(child)
-            If inner IsNot Nothing Then Return inner
-        Next
-        Return Nothing
     End Function
 
     Private Shared Function Texts(nodes As TreeNodeCollection) As String()
@@ -255,16 +222,16 @@ Public Class WizardTests
                 Dim store = Path.Combine(Path.GetTempPath, Path.GetRandomFileName)
                 Environment.SetEnvironmentVariable("FLICKRNET_STORE", store)
                 DataTests.Settings("Flickr_recent_folder") = Path.GetDirectoryName(files(0))
-                Using f As New flickr_upload
+                Using f As New flickr_upload, watch = Dialogs.Watched()
                     f.Show()
-                    ConfirmNextDialog(f)
+                    Dialogs.Answer(Dialogs.Press("OK"))
                     f.ToolStripButton2.PerformClick()  ' Open folder...
                     Assert.Equal(2, f.dgv.Rows.Count)
                     For Each r As DataGridViewRow In f.dgv.Rows
                         r.Cells("title").Value = If(r.Cells("filename").Value = "a.jpg", "Red sea", "Green hills")
                     Next
                     f.CheckBox3.Checked = True
-                    ConfirmNextDialog(f)
+                    Dialogs.Answer(Dialogs.Press("OK"))
                     f.ToolStripButton1.PerformClick()  ' Upload, after the sign-in page
                     Assert.Equal("Done. 2 of 2 photos uploaded, 0 failed.", f.status.Text)
                 End Using
