@@ -254,12 +254,6 @@ Namespace Global
                 MyBase.New(builder)
             End Sub
 
-            Public ReadOnly Property ID As Integer
-                Get
-                    Return CInt(Me("ID"))
-                End Get
-            End Property
-
             Public ReadOnly Property Hodnota As String
                 Get
                     Return CStr(Me("Hodnota"))
@@ -386,12 +380,6 @@ Namespace Global
             Friend Sub New(ByVal builder As DataRowBuilder)
                 MyBase.New(builder)
             End Sub
-
-            Public ReadOnly Property ID As Integer
-                Get
-                    Return CInt(Me("ID"))
-                End Get
-            End Property
 
             Public ReadOnly Property Text As String
                 Get
