@@ -268,6 +268,7 @@ Public Class MainWindowTests
     Public Sub QueueIsSavedFromItsMenuAndReadBack()
         Dim fn = TempFile(".soap")
         Using f = Shown()
+            Listed(f, "a.jpg")
             funkce.SeznamZmen.AddRange({New PopisZmen("315", "EXIF.Image.Artist", "String", "Old", "Jan Novak", Nothing),
                                         New PopisZmen("274", "EXIF.Image.Orientation", "Short", CUShort(1), CUShort(6), Nothing),
                                         New PopisZmen("270", "EXIF.Image.ImageDescription", "String", Nothing, "Lake", "<<$SAA;x;"" at dusk"">>"),
@@ -290,6 +291,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub LoadingAQueueOverQueuedChangesAsksFirst()
         Using f = Shown()
+            Listed(f, "a.jpg")
             Dim queued As New PopisZmen("315", "EXIF.Image.Artist", "String", "Old", "New", Nothing)
             funkce.SeznamZmen.Add(queued)
             Dim queue = funkce.SeznamZmen
@@ -417,23 +419,89 @@ Public Class MainWindowTests
         Assert.Equal(New Point(80, 90), S("MainWindowLocation"))
     End Sub
 
-    ''' <summary>Photos listed as Open lists them, not on disk (a listed file that exists is read through WPF).</summary>
+    ''' <summary>Photos dropped on the window, not on disk (a listed file that exists is read through WPF).</summary>
     Private Shared Function Listed(f As Form1, ParamArray names As String()) As String()
         Dim dir = Path.Combine(Path.GetTempPath, Path.GetRandomFileName)
         Dim files = names.Select(Function(n) Path.Combine(dir, n)).ToArray
-        For Each fn In files
-            f.filelist.Items.Add(New ComboboxItem_ex(Path.GetFileName(fn), fn))
-        Next
+        Dim drop As New DragEventArgs(New DataObject(DataFormats.FileDrop, files), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
+        GetType(Form).GetMethod("OnDragDrop", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {drop})
         Return files
     End Function
+
+    ''' <summary>KML import (File > Import GPS): ImportGPS reads the file's point, looks up the six GPS tags (through WPF's Metadata, by class and name split at the first dot, as here) and queues them.</summary>
+    <Fact>
+    Public Sub KmlImportQueuesTheSixGpsTags()
+        Dim kml = TempFile(".kml")
+        File.WriteAllText(kml, "<kml xmlns=""http://www.opengis.net/kml/2.2""><Placemark><Point><coordinates>-14.5,50.25,230</coordinates></Point></Placemark></kml>")
+        Dim gps = New GoogleEarth().GetGPSinfoFromFile(kml)
+        Assert.Equal({"W", "N", "0"}, {gps.GPSLongitudeRef, gps.GPSLatitudeRef, gps.GPSAltitudeRef})
+        Assert.Equal({14.5, 50.25, 230.0}, {gps.GPSLongitude, gps.GPSLatitude, gps.GPSAltitude})
+        Dim names = {"EXIF.GPSInfo.GPSAltitude", "EXIF.GPSInfo.GPSAltitudeRef", "EXIF.GPSInfo.GPSLatitude", "EXIF.GPSInfo.GPSLatitudeRef", "EXIF.GPSInfo.GPSLongitude", "EXIF.GPSInfo.GPSLongitudeRef"}
+        Using f = Shown()
+            Dim queue = GetType(Form1).GetMethod("Add2PopisZmen", BindingFlags.NonPublic Or BindingFlags.Instance)
+            For Each n In names
+                Dim dot = n.IndexOf("."c)
+                Dim row = funkce.MDXML.GetMetadataDatatable.Select(String.Format("TagClass='{0}' AND TagName='{1}'", n.Substring(0, dot), n.Substring(dot + 1)))(0)
+                queue.Invoke(f, {row, Nothing, "x", Nothing})
+            Next
+            Assert.Equal(names, funkce.SeznamZmen.Cast(Of PopisZmen).Select(Function(x) x.Nazev))
+        End Using
+    End Sub
+
+    ''' <summary>A fresh window offers no commit (SaveChanges starts from the first listed photo).</summary>
+    <Fact>
+    Public Sub FreshWindowHasCommitDisabled()
+        Using f = Shown()
+            Assert.False(f.Commit_btn.Enabled)
+            Assert.False(f.CommitChangesToolStripMenuItem.Enabled)
+            Assert.False(f.ToolStripButton9.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FileSaveCommitsAsCommitDoes()
+        S("AdvancedMode") = False
+        Using f = Shown()
+            Listed(f, "a.jpg")
+            funkce.SeznamZmen.Add(New PopisZmen("315", "EXIF.Image.Artist", "String", "Old", "New", Nothing))
+            ' SaveChanges writes through WPF: here each click ends where the commit handler calls it
+            Dim commit = Assert.Throws(Of FileNotFoundException)(Sub() f.Commit_btn.PerformClick())
+            Dim save = Assert.Throws(Of FileNotFoundException)(Sub() f.SaveToolStripMenuItem1.PerformClick())
+            Assert.Equal(commit.FileName, save.FileName)
+            Assert.Contains("Form1.ToolStripButton12_Click", save.StackTrace)
+        End Using
+    End Sub
+
+    ''' <summary>Dropped photos and those opened by Ctrl+O reach the list the tools read (funkce.SeznamFotek).</summary>
+    <Fact>
+    Public Sub DroppedAndCtrlOPhotosReachThePhotoList()
+        Dim c = TempFile(".jpg")
+        Using f = Shown()
+            Dim files = Listed(f, "a.jpg", "notes.txt", "b.png")
+            Assert.Equal({files(0), files(2)}, funkce.SeznamFotek.Cast(Of String))
+            ' c goes before it is read (reading goes through WPF)
+            WritePhoto(c, 2, 2)
+            Answer(Sub(d)
+                       ChooseFile(c)(d)
+                       File.Delete(c)
+                   End Sub)
+            GetType(Form).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {New KeyEventArgs(Keys.Control Or Keys.O)})
+            Assert.Equal({files(0), files(2), c}, funkce.SeznamFotek.Cast(Of String))
+            Assert.Equal("Photos selected: 3", f.Label6.Text)
+        End Using
+    End Sub
 
     <Fact>
     Public Sub RemoveTakesTheSelectedPhotoOffTheList()
         Using f = Shown()
             Dim files = Listed(f, "a.jpg", "b.jpg", "c.jpg")
             f.filelist.SelectedIndex = 1
+            ' a list that keeps a selection when the selected photo goes (Mono's clears it): one click still takes one
+            Dim keep As EventHandler = Sub() If f.filelist.SelectedIndex = -1 AndAlso f.filelist.Items.Count > 0 Then f.filelist.SelectedIndex = 0
+            AddHandler f.filelist.SelectedIndexChanged, keep
             funkce.SeznamZmen.Add(New PopisZmen("315", "EXIF.Image.Artist", "String", "Old", "New", Nothing))
             f.ToolStripButton9.PerformClick()
+            RemoveHandler f.filelist.SelectedIndexChanged, keep
             Assert.Equal({files(0), files(2)}, f.filelist.Items.Cast(Of ComboboxItem_ex).Select(Function(x) x.Hodnota))
             Assert.Equal("Photos selected: 2", f.Label6.Text)
             Assert.Equal(1, funkce.SeznamZmen.Count)
@@ -541,6 +609,7 @@ Public Class MainWindowTests
     Public Sub ExportWritesTheTagListAsText()
         Dim fn = TempFile(".txt")
         Using f = Shown()
+            Listed(f, "a.jpg")
             Dim seen = Answer(Press("OK"), ChooseFile(fn))
             f.ExportimportToolStripMenuItem.PerformClick()
             Assert.Equal(2, seen.Count)

@@ -56,7 +56,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub ToolStripButton12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommitChangesToolStripMenuItem.Click, Commit_btn.Click
+    Private Sub ToolStripButton12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommitChangesToolStripMenuItem.Click, Commit_btn.Click, SaveToolStripMenuItem1.Click
         SaveChanges()
 
 
@@ -190,7 +190,7 @@ Partial Public Class Form1
         ' The current file is reloaded so the editor shows the values now on disk.
         NacteniDat(funkce.GetCurrentFileName)
     End Sub
-    Private Sub ToolStripButton9_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButton9.Click
+    Private Sub ToolStripButton9_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
         ClearFileList(False)
         SeznamFotekUpdate()
 
@@ -405,27 +405,27 @@ Partial Public Class Form1
                 ' Nothing is written here. The six GPS tags are only queued, each replacing any
                 ' queued change for the same tag.
                 NewData = New Metadata([of].FileName, MDXML.GetMetadataDatatable)
-                tagToEdit = NewData.GetDataByName(Metadata.GetClassAndTagName("GPSInfo.GPSAltitude"))
+                tagToEdit = NewData.GetDataByName(Metadata.GetClassAndTagName("EXIF.GPSInfo.GPSAltitude"))
                 ' Altitude is queued as a rational, while latitude and longitude go through
                 ' GetGPSObject. The Ref tags are queued unchanged.
                 hodnota = Metadata.GetRationalFromDouble(currentGPSinfo.GPSAltitude)
                 Add2PopisZmen(tagToEdit, Nothing, hodnota, Nothing)
 
-                tagToEdit = NewData.GetDataByName(Metadata.GetClassAndTagName("GPSInfo.GPSAltitudeRef"))
+                tagToEdit = NewData.GetDataByName(Metadata.GetClassAndTagName("EXIF.GPSInfo.GPSAltitudeRef"))
                 Add2PopisZmen(tagToEdit, Nothing, currentGPSinfo.GPSAltitudeRef, Nothing)
 
-                tagToEdit = NewData.GetDataByName(Metadata.GetClassAndTagName("GPSInfo.GPSLatitude"))
+                tagToEdit = NewData.GetDataByName(Metadata.GetClassAndTagName("EXIF.GPSInfo.GPSLatitude"))
                 hodnota = Metadata.GetGPSObject(currentGPSinfo.GPSLatitude)
                 Add2PopisZmen(tagToEdit, Nothing, hodnota, Nothing)
 
-                tagToEdit = NewData.GetDataByName(Metadata.GetClassAndTagName("GPSInfo.GPSLatitudeRef"))
+                tagToEdit = NewData.GetDataByName(Metadata.GetClassAndTagName("EXIF.GPSInfo.GPSLatitudeRef"))
                 Add2PopisZmen(tagToEdit, Nothing, currentGPSinfo.GPSLatitudeRef, Nothing)
 
-                tagToEdit = NewData.GetDataByName(Metadata.GetClassAndTagName("GPSInfo.GPSLongitude"))
+                tagToEdit = NewData.GetDataByName(Metadata.GetClassAndTagName("EXIF.GPSInfo.GPSLongitude"))
                 hodnota = Metadata.GetGPSObject(currentGPSinfo.GPSLongitude)
                 Add2PopisZmen(tagToEdit, Nothing, hodnota, Nothing)
 
-                tagToEdit = NewData.GetDataByName(Metadata.GetClassAndTagName("GPSInfo.GPSLongitudeRef"))
+                tagToEdit = NewData.GetDataByName(Metadata.GetClassAndTagName("EXIF.GPSInfo.GPSLongitudeRef"))
                 Add2PopisZmen(tagToEdit, Nothing, currentGPSinfo.GPSLongitudeRef, Nothing)
                 StatusBar.Text = MDXML.Get_MessagesByID(62, "")
             End With
@@ -538,30 +538,29 @@ Partial Public Class Form1
                     lbi.METAROW = mdr_new
                     GroupedComboBox1.SelectedItem = lbi 'updatuje vybranu polozku v ListBoxu v sekci EXIF
 
+                    ' Old and new value are both the current Value, so this change carries
+                    ' only the new AdvancedFeatures mask.
+                    pz = New EXIFeditor.PopisZmen(mdr_new.Tag, _
+                                                mdr_new.TagClass & "." & mdr_new.Name, _
+                                                mdr_new.Type, _
+                                                mdr_new.Value, _
+                                                mdr_new.Value, _
+                                                mdr_new.AdvancedFeatures)
+
+
+                    ' TagVSeznamuZmen returns -1 when the tag is not queued, so the queue
+                    ' holds at most one entry per tag.
+                    indexZmen = funkce.TagVSeznamuZmen(mdr_new.Tag)
+
+                    If indexZmen = -1 Then
+                        'Tag neni ve seznamu zmen, tzn. nebyl nikdy zmenen, prida se do listu
+                        funkce.SeznamZmen.Add(pz)
+                    Else
+                        'Tag je ve seznamu, takze se prepise jeho hodnota
+                        funkce.SeznamZmen.Item(indexZmen) = pz
+                    End If
+
                     If My.Settings.AdvancedMode = True Then
-
-                        ' Old and new value are both the current Value, so this change carries
-                        ' only the new AdvancedFeatures mask.
-                        pz = New EXIFeditor.PopisZmen(mdr_new.Tag, _
-                                                    mdr_new.TagClass & "." & mdr_new.Name, _
-                                                    mdr_new.Type, _
-                                                    mdr_new.Value, _
-                                                    mdr_new.Value, _
-                                                    mdr_new.AdvancedFeatures)
-
-
-                        ' TagVSeznamuZmen returns -1 when the tag is not queued, so the queue
-                        ' holds at most one entry per tag.
-                        indexZmen = funkce.TagVSeznamuZmen(mdr_new.Tag)
-
-                        If indexZmen = -1 Then
-                            'Tag neni ve seznamu zmen, tzn. nebyl nikdy zmenen, prida se do listu
-                            funkce.SeznamZmen.Add(pz)
-                        Else
-                            'Tag je ve seznamu, takze se prepise jeho hodnota
-                            funkce.SeznamZmen.Item(indexZmen) = pz
-                        End If
-
                         'zobrazeni zmen
                         Me.ZobrazitZmeny()
                         Me.Zmeny()
@@ -841,6 +840,10 @@ Partial Public Class Form1
             ' (-100, -50), and dragging 10 px left sets X to 10 - (-100) = 110.
             preview_panel.AutoScrollPosition = New Point((deltaX - preview_panel.AutoScrollPosition.X), (deltaY - preview_panel.AutoScrollPosition.Y))
         End If
+    End Sub
+
+    Private Sub nahled_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles nahled.MouseDown
+        m_PanStartPoint = New Point(e.X, e.Y)
     End Sub
 
     Private Sub ToolStripButton8_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton8.Click

@@ -408,6 +408,7 @@ Partial Public Class Form1
         ToolStripButton9.Enabled = Not filelist.Items.Count.Equals(0)
         ToolStripButton10.Enabled = Not filelist.Items.Count.Equals(0)
 
+        SeznamFotekUpdate()
         Zmeny()
     End Sub
 
@@ -436,6 +437,7 @@ Partial Public Class Form1
                 VelkyNahled()
             Case Keys.O
                 OtevritSoubor()
+                SeznamFotekUpdate()
             Case Keys.P
                 Options()
             Case Keys.S
