@@ -111,6 +111,9 @@ Friend Class EditModification
             TextBox6.Enabled = AFisON
             CheckBox1.Checked = AFisON
 
+            ' The editor goes into the "New value:" row, in the column and size of the old value.
+            editLocation = New Point(TextBox4.Left, Label5.Top - 3)
+            editSize = TextBox4.Size
             ' An editor is created only when a new value exists. With no new value the dialog
             ' shows no editor, and GetNewValue then hits a missing control, which the catch turns
             ' into Nothing.
