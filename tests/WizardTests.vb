@@ -151,13 +151,18 @@ Public Class WizardTests
         KeepingSettings({"FDO_output_path", "FDO_output_mode", "FDO_date_mode", "FDO_date_option_tag", "FDO_rename_active", "FDO_rename_mask", "FileRenameRecentMask"},
             Sub()
                 Dim out = Path.GetTempPath
-                ' Load lists the date tags through Metadata (WPF), so the tag is put in as it would
+                ' Load lists the date tags through Metadata (WPF), so they are put in as Load does, the first selected
+                Dim dateTags = Sub(o As FileDateOptions)
+                                   o.typ_datumu.Items.Add(New ComboboxItem_ex("EXIF.Image.DateTime", "Image.DateTime"))
+                                   o.typ_datumu.Items.Add(New ComboboxItem_ex("EXIF.Photo.DateTimeOriginal", "Photo.DateTimeOriginal"))
+                                   o.typ_datumu.SelectedIndex = 0
+                               End Sub
                 Using o As New FileDateOptions
-                    o.typ_datumu.Items.Add(New ComboboxItem_ex("EXIF.Image.DateTime", "Image.DateTime"))
+                    dateTags(o)
                     o.RadioButton5.Checked = True
                     o.TextBox1.Text = out
                     o.RadioButton3.Checked = True
-                    o.typ_datumu.SelectedIndex = 0
+                    o.typ_datumu.SelectedIndex = 1
                     o.CheckBox2.Checked = True
                     o.TextBox2.Text = "{filename}_x"
                     o.ToolStripButton1.PerformClick()
@@ -167,14 +172,16 @@ Public Class WizardTests
                 Assert.Equal(out, s("FDO_output_path"))
                 Assert.Equal(1, s("FDO_output_mode"))
                 Assert.Equal(2, s("FDO_date_mode"))
-                Assert.Equal("Image.DateTime", s("FDO_date_option_tag"))
+                Assert.Equal("Photo.DateTimeOriginal", s("FDO_date_option_tag"))
                 Assert.True(s("FDO_rename_active"))
                 Assert.Equal("{filename}_x", s("FDO_rename_mask"))
                 ' the dialog opened again shows them (its Load reads them, after the WPF part)
                 Using o As New FileDateOptions
+                    dateTags(o)
                     o.GetType.GetMethod("LoadOptions", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(o, Nothing)
                     Assert.True(o.RadioButton5.Checked)
                     Assert.True(o.RadioButton3.Checked)
+                    Assert.Equal("Photo.DateTimeOriginal", DirectCast(o.typ_datumu.SelectedItem, ComboboxItem_ex).Hodnota)
                     Assert.Equal(out, o.TextBox1.Text)
                     Assert.True(o.CheckBox2.Checked)
                     Assert.Equal("{filename}_x", o.TextBox2.Text)

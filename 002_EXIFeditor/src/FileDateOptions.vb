@@ -130,7 +130,10 @@ Public Class FileDateOptions
                 TextBox1.Text = .FDO_output_path
                 SetCheckedRB(exp_output_fld, .FDO_output_mode)
                 SetCheckedRB(exp_date, .FDO_date_mode)
-                typ_datumu.SelectedValue = .FDO_date_option_tag
+                ' The combo is filled by Items.Add, so the item is found by its value.
+                For Each hod As ComboboxItem_ex In typ_datumu.Items
+                    If hod.Hodnota = .FDO_date_option_tag Then typ_datumu.SelectedItem = hod
+                Next
                 CheckBox2.Checked = .FDO_rename_active
                 TextBox2.Text = .FDO_rename_mask
             End With
