@@ -67,4 +67,44 @@ Public Class ConsoleToolTests
         Assert.Equal("<<$SAA;""Jan""", z.AdvancedFeature)
         Assert.Equal("Contoso", DirectCast(back(0), PopisZmen).NovaHodnota)
     End Sub
+
+    <Fact>
+    Public Sub XmlExportOfTheMainProgramIsRead()
+        ' 001 has an EXIFeditor.My.MySettings too, so 002's settings are reached through its assembly
+        Dim s As Object = GetType(PopisZmen).Assembly.GetType("EXIFeditor.My.MySettings").GetProperty("Default").GetValue(Nothing)
+        Dim fn = Path.Combine(Path.GetTempPath, Path.GetRandomFileName & ".xml")
+        ' laid out as File > Export writes it (Form1.4.vb Export2XML, ZapsatXMLJednohoSouboru)
+        Using w As New Xml.XmlTextWriter(fn, Text.Encoding.UTF8)
+            w.Formatting = Xml.Formatting.Indented
+            w.Indentation = 4
+            w.WriteStartDocument()
+            w.WriteComment("Exported EXIF data of " & fn & " by MetaEditor")
+            w.WriteStartElement(s.XML_export_root_title)
+            w.WriteAttributeString("version", s.XML_export_version)
+            w.WriteStartElement("file")
+            w.WriteAttributeString("filename", Path.Combine(Path.GetTempPath, "a.jpg"))
+            For Each t In {({"271", "EXIF", "Image.Make", "String", "Contoso"}), ({"315", "EXIF", "Image.Artist", "String", "Jan"})}
+                w.WriteStartElement("Tag")
+                w.WriteAttributeString("ID", t(0))
+                w.WriteAttributeString("Class", t(1))
+                w.WriteAttributeString("Name", t(2))
+                w.WriteAttributeString("Type", t(3))
+                w.WriteAttributeString("Value", t(4))
+                w.WriteEndElement()
+            Next
+            w.WriteEndElement()
+            w.WriteEndElement()
+            w.WriteEndDocument()
+        End Using
+        ' as -SOAP=<file>.xml reads it. Under Mono the values stop at GetNewValue (it reads Metadata's
+        ' type names, and Metadata does not load), so what shows here is the export's file found and selected.
+        Dim out = Console.Out, log As New StringWriter
+        Console.SetOut(log)
+        Try
+            Call New ReadSourceFile(fn).GetModificationList()
+        Finally
+            Console.SetOut(out)
+        End Try
+        Assert.Contains("Selected file: a.jpg, loading data...", log.ToString)
+    End Sub
 End Class

@@ -58,7 +58,7 @@ Public Class ReadSourceFile
             xdoc = New XmlDocument
             xdoc.XmlResolver = Nothing
             xdoc.Load(SourceFile)
-            xNode = xdoc.SelectSingleNode("ExifEditor")
+            xNode = xdoc.SelectSingleNode("MetaEditor")
             If xNode.ChildNodes.Count > 1 Then
                 Console.WriteLine("Multiple file source detected. Select metadata source to read data from:")
                 For Each _xnode As XmlNode In xNode.ChildNodes
@@ -104,7 +104,7 @@ Public Class ReadSourceFile
     Private Function GetNodeByFilename(ByVal fn As String) As XmlNode
         Dim _chnode As XmlNode = Nothing
         Dim xnode As XmlNode = Nothing
-        xnode = xdoc.SelectSingleNode("ExifEditor")
+        xnode = xdoc.SelectSingleNode("MetaEditor")
         Try
             For Each _chnode In xnode.ChildNodes
                 If _chnode.Attributes("filename").Value = fn Then
