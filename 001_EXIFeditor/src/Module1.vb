@@ -707,6 +707,8 @@ Module Module1
 
             'pokud existuje soubor v destinaci, tak postupuj
             If System.IO.File.Exists(TargetFilename) Then
+                SeznamZmenCMD.Clear()
+                EXIFDB.Clear()
                 'nacist data z originalniho a ciloveho souboru
                 Dim SourceMetaData As New Metadata(file)
                 SourceMetaData.ReadAllMetadata()
@@ -716,7 +718,7 @@ Module Module1
                 For Each tag In MData.Values
                     dr = CType(EXIFDB.NewRow, ExifTagsRow)
                     With dr
-                        .selected = Not vystup.Contains(tag.Name)
+                        .selected = Not vystup.Contains(String.Format("({0}) {1}", tag.ID, tag.Name))
                         .filename = file
                         .ID = tag.Tag
                         .name = tag.TagClass & "." & tag.Name
