@@ -122,6 +122,33 @@ Public Class GeotaggerTests
         Assert.Equal("", g.isInInterval(Local(#6/3/2024 8:05:00 AM#)))
     End Sub
 
+    <Fact>
+    Public Sub TrackWithTwoSegmentsKeepsThePointsOfBoth()
+        ' a recording paused and resumed: one track, two trkseg
+        Dim fn = Path.Combine(Path.GetTempPath, Path.GetRandomFileName & ".gpx")
+        Call <gpx xmlns="http://www.topografix.com/GPX/1/1" version="1.1">
+                 <trk><name>Walk</name>
+                     <trkseg>
+                         <trkpt lat="50.10" lon="14.26"><ele>250.5</ele><time>2024-06-02T08:00:00Z</time></trkpt>
+                         <trkpt lat="50.11" lon="14.27"><ele>250.5</ele><time>2024-06-02T08:04:00Z</time></trkpt>
+                     </trkseg>
+                     <trkseg>
+                         <trkpt lat="50.20" lon="14.36"><ele>250.5</ele><time>2024-06-02T09:00:00Z</time></trkpt>
+                         <trkpt lat="50.21" lon="14.37"><ele>250.5</ele><time>2024-06-02T09:04:00Z</time></trkpt>
+                     </trkseg>
+                 </trk>
+             </gpx>.Save(fn)
+        Dim g As New GPXUtilClass
+        g.AddGPX(fn)
+        Assert.Equal(4, DirectCast(g(fn)("Walk"), GPXUtilClass.GPXTrack).TrackPoints.Count)
+        ' as the auto-assign does, for a photo taken during the first segment
+        Dim photo = Local(#6/2/2024 8:05:00 AM#)
+        Assert.Equal(fn, g.isInInterval(photo))
+        Dim c = g.GetCoordsByTime(g.isInInterval(photo), photo)
+        Assert.Equal(50.11D, c.Latitude)
+        Assert.Equal(14.27D, c.Longitude)
+    End Sub
+
     ''' <summary>Names each picture by its resource name, since the weather pictures are all the same blank placeholder.</summary>
     Private Class NamedResources
         Inherits ResourceManager

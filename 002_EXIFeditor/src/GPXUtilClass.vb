@@ -234,9 +234,9 @@ Public Class GPXUtilClass
                     ' this file.
                     Dim nodeName = node.SelectSingleNode("g:name", xdnsm)
                     mGPXname = nodeName.InnerText
+                    mTrackArray = New ArrayList
                     For Each child As XmlNode In node.ChildNodes
                         If child.Name.ToLower = "trkseg" Then
-                            mTrackArray = New ArrayList
                             For Each leaf As XmlNode In child.ChildNodes
                                 ' Each point has its own Try, so a point with a missing or
                                 ' unparsable lat, lon, ele or time is dropped and the rest of the
