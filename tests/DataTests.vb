@@ -45,6 +45,21 @@ Public Class DataTests
         Assert.Empty(md.Get_Metadata_DataByTagName("Image.NoSuchTag"))
     End Sub
 
+    ''' <summary>Each tag of the data file, picked in the new-tag dialog, gets the editor its EditControl names (the main window makes it the same way).</summary>
+    <Fact>
+    Public Sub EveryTagGetsAnEditorWhenPicked()
+        Loaded()
+        Using t As New NewExifTag
+            t.Show()
+            Dim without As New List(Of String)
+            For i = t.GroupedComboBox1.Items.Count - 1 To 0 Step -1  ' each pick changes the selection
+                t.GroupedComboBox1.SelectedIndex = i
+                If Not t.Controls.Cast(Of Windows.Forms.Control).Any(Function(c) TypeOf c Is edit_tb OrElse TypeOf c Is edit_date OrElse TypeOf c Is edit_rational OrElse TypeOf c Is edit_GPS OrElse TypeOf c Is edit_byte) Then without.Add(t.GroupedComboBox1.Text)
+            Next
+            Assert.Empty(without)
+        End Using
+    End Sub
+
     ''' <summary>Metadata.GetStringValue shows indexy(CInt(value)).Label: the position is the value.</summary>
     <Fact>
     Public Sub IndexLabelsSitAtThePositionOfTheirValue()
