@@ -96,6 +96,8 @@ Public Class WizardTests
                     w.Rezim = RemoveTagsWizard.MujRezim.RemoveMetadata
                     w.Show()
                     w.Wizard1.Next()
+                    Assert.Equal("Remove metadata - Step 2 of 7", w.Text)
+                    Assert.Equal({"Photos", "Choose the photos."}, {w.Header1.Title, w.Header1.Description})
                     Assert.Equal(2, w.seznam_fotek.Controls.Count)
                     w.Wizard1.Next()
                     Assert.Equal(Path.GetDirectoryName(files(0)), w.TextBox1.Text)
@@ -108,7 +110,7 @@ Public Class WizardTests
                     w.CheckBox3.Checked = True
                     w.FlatComboBox2.SelectedIndex = 0  ' the saved list "Authors"
                     w.Wizard1.Next()
-                    Assert.StartsWith("Remove metadata - step 6 of 7", w.Text)
+                    Assert.Equal("Remove metadata - Step 6 of 7", w.Text)
                     Assert.Equal("Summary", w.Header1.Title)
                     Dim nodes = w.tree_summary.Nodes
                     Assert.Equal(files, Texts(nodes("files_node").Nodes))
@@ -138,11 +140,11 @@ Public Class WizardTests
             Assert.Same(w.wp_predvolby, w.Wizard1.Page)
             w.Wizard1.Next()
             Assert.Same(w.wp_zpracovani, w.Wizard1.Page)
-            Assert.StartsWith("Export thumbnails - step 6 of 7", w.Text)
+            Assert.Equal("Export thumbnails - Step 6 of 7", w.Text)
             Assert.Equal({"Export thumbnails"}, Texts(w.tree_summary.Nodes("action_node").Nodes))
             w.Wizard1.Back()
             Assert.Same(w.wp_predvolby, w.Wizard1.Page)
-            Assert.StartsWith("Export thumbnails - step 4 of 7", w.Text)
+            Assert.Equal("Export thumbnails - Step 4 of 7", w.Text)
         End Using
     End Sub
 

@@ -11,8 +11,7 @@ Public Class RemoveTagsWizard
     Private StepsMsgs() As Integer = Nothing
     ''' <summary>
     ''' One message ID per wizard page, in page order, indexed by stepIndex - 1. Each message must
-    ''' hold "title|description". Entry 1 also serves as the window-title format, with {0} the step
-    ''' and {1} the page count.
+    ''' hold "title|description". The window title is maintitle and message 153 ("Step {0} of {1}").
     ''' </summary>
     Private StepsMsgsRemoveMetadata() As Integer = {217, 218, 219, 220, 221, 222, 223}
     Private StepsMsgsExportThumbs() As Integer = {226, 227, 228, 229, 230, 231, 232}
@@ -111,7 +110,7 @@ Public Class RemoveTagsWizard
     ''' </summary>
     Private Sub UpdateTitle()
         Dim CurrentPage As Control = Nothing
-        Me.Text = String.Format(MDXML.Get_MessagesByID(StepsMsgs(1), ""), stepIndex, Wizard1.Pages.Count)
+        Me.Text = maintitle & " - " & String.Format(MDXML.Get_MessagesByID(153, ""), stepIndex, Wizard1.Pages.Count)
         Header1.Title = MDXML.Get_MessagesByID(StepsMsgs(stepIndex - 1), "").Split("|")(0)
         Header1.Description = MDXML.Get_MessagesByID(StepsMsgs(stepIndex - 1), "").Split("|")(1)
 
