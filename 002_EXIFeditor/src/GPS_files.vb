@@ -24,10 +24,11 @@ Namespace Global
                 col = New DataColumn("ID", GetType(Integer))
                 col.AutoIncrement = True
                 Columns.Add(col)
-                Columns.Add("status_img", GetType(Byte()))
-                Columns.Add("obrazek", GetType(Byte()))
                 Columns.Add("filename", GetType(String))
                 Columns.Add("datum", GetType(Date))
+                ' Indexes 3 and 4: geotagger's DataGridView2_CellMouseEnter picks its popups by column index.
+                Columns.Add("obrazek", GetType(Byte()))
+                Columns.Add("status_img", GetType(Byte()))
                 Columns.Add("latitude", GetType(String))
                 Columns.Add("longitude", GetType(String))
                 Columns.Add("altitude", GetType(String))
