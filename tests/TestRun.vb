@@ -17,6 +17,8 @@ Public Class TestRun
         MyBase.New(sink)
         ' Mono keeps user.config under LocalApplicationData, which is XDG_DATA_HOME
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", SettingsHome)
+        ' Mono's file dialogs open in the folder they last showed (~/.mono/mwf_config), which may be gone: here the temp folder
+        GetType(Form).Assembly.GetType("System.Windows.Forms.MWFConfig")?.GetMethod("SetValue").Invoke(Nothing, {"FileDialog", "LastFolder", Path.GetTempPath})
         AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Directory.Exists(SettingsHome) Then Directory.Delete(SettingsHome, True)
         ' NewExifTag has a field of type Metadata. Under Mono its class loads only while Metadata has
         ' not failed to load yet, and the panorama dialog's reading of a photo makes it fail.
