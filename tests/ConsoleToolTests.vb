@@ -70,8 +70,7 @@ Public Class ConsoleToolTests
 
     <Fact>
     Public Sub XmlExportOfTheMainProgramIsRead()
-        ' 001 has an EXIFeditor.My.MySettings too, so 002's settings are reached through its assembly
-        Dim s As Object = GetType(PopisZmen).Assembly.GetType("EXIFeditor.My.MySettings").GetProperty("Default").GetValue(Nothing)
+        Dim s = DataTests.Settings
         Dim fn = Path.Combine(Path.GetTempPath, Path.GetRandomFileName & ".xml")
         ' laid out as File > Export writes it (Form1.4.vb Export2XML, ZapsatXMLJednohoSouboru)
         Using w As New Xml.XmlTextWriter(fn, Text.Encoding.UTF8)
@@ -79,8 +78,8 @@ Public Class ConsoleToolTests
             w.Indentation = 4
             w.WriteStartDocument()
             w.WriteComment("Exported EXIF data of " & fn & " by MetaEditor")
-            w.WriteStartElement(s.XML_export_root_title)
-            w.WriteAttributeString("version", s.XML_export_version)
+            w.WriteStartElement(s("XML_export_root_title"))
+            w.WriteAttributeString("version", s("XML_export_version"))
             w.WriteStartElement("file")
             w.WriteAttributeString("filename", Path.Combine(Path.GetTempPath, "a.jpg"))
             For Each t In {({"271", "EXIF", "Image.Make", "String", "Contoso"}), ({"315", "EXIF", "Image.Artist", "String", "Jan"})}

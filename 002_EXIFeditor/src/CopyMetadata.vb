@@ -317,14 +317,15 @@ Public Class CopyMetadata
                 End If
             Next
             ' Copied tags go into the target file through its own Metadata; removals into the source.
+            Dim mdCil As New EXIFeditor.Metadata(CilovySoubor, MDXML.GetMetadataDatatable)
             Select Case operace
                 Case CopyMetadata.OperationType.Copy
-                    Me.log = New EXIFeditor.Metadata(CilovySoubor, MDXML.GetMetadataDatatable).ZapsatBezRekomprese(zmeny, False, Path.GetDirectoryName(CilovySoubor), , TiffCompressOption.None)
+                    Me.log = mdCil.ZapsatBezRekomprese(zmeny, False, Path.GetDirectoryName(CilovySoubor), , TiffCompressOption.None)
                 Case CopyMetadata.OperationType.Move
                     ' The target is written before anything is removed from the source, so if this
                     ' write throws, the Catch is reached and the source keeps its tags. Me.log
                     ' holds only the result of the second write.
-                    Me.log = New EXIFeditor.Metadata(CilovySoubor, MDXML.GetMetadataDatatable).ZapsatBezRekomprese(zmeny, False, Path.GetDirectoryName(CilovySoubor), , TiffCompressOption.None)
+                    Me.log = mdCil.ZapsatBezRekomprese(zmeny, False, Path.GetDirectoryName(CilovySoubor), , TiffCompressOption.None)
                     Me.log = md.ZapsatBezRekomprese(zmeny_del, False, Path.GetDirectoryName(ZdrojovySoubor), , TiffCompressOption.None)
                 Case CopyMetadata.OperationType.Delete
                     Me.log = md.ZapsatBezRekomprese(zmeny_del, False, Path.GetDirectoryName(ZdrojovySoubor), , TiffCompressOption.None)
