@@ -121,7 +121,9 @@ Public Class ReadSourceFile
         Dim o As Object = Nothing
         Try
             Select Case TagType
-                Case Metadata.T_Date, Metadata.T_Time
+                Case Metadata.T_Date
+                    o = Date.ParseExact(TagHodnota, "yyyy:MM:dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
+                Case Metadata.T_Time
                     o = CDate(TagHodnota)
                 Case Metadata.T_Rational, Metadata.T_SRational
                     o = Metadata.GetRationalFromString(TagHodnota)

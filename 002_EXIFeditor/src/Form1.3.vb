@@ -185,7 +185,7 @@ Partial Public Class Form1
 
     Private Sub MEcmdToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MEcmdToolStripMenuItem.Click
         ' With /k, the console stays open after mecmd.exe exits.
-        Process.Start("cmd.exe", "/k mecmd.exe")
+        Process.Start(New ProcessStartInfo("cmd.exe", "/k mecmd.exe") With {.WorkingDirectory = Application.StartupPath})
     End Sub
 
     Private Sub UploadPicturesToFlickrToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles UploadPicturesToFlickrToolStripMenuItem.Click
