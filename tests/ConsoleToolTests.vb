@@ -38,10 +38,11 @@ Public Class ConsoleToolTests
     End Sub
 
     <Fact>
-    Public Sub RepeatedSwitchKeepsTheFirstValue()
+    Public Sub RepeatedOrUnknownSwitchIsInvalidSyntax()
         Dim a = Parse("-GPX=a.gpx", "-TIMEZONE=1", "-TIMEZONE=5")
         Assert.Equal("1", a.SwitchesList(Arguments.SwitchesEnum.TIMEZONE))
-        Assert.False(a.InvalidSyntax)
+        Assert.True(a.InvalidSyntax)
+        Assert.True(Parse("-GPX=a.gpx", "-SUBDIR").InvalidSyntax)
     End Sub
 
     <Fact>

@@ -156,7 +156,7 @@ Class Arguments
             Case "-EXCLUDE"
                 Return SwitchesEnum.EXCLUDE
             Case Else
-                Return Nothing
+                Throw New ArgumentException(StringName)
         End Select
 
     End Function
@@ -189,7 +189,6 @@ Class Arguments
                 m_error = True
             End Try
         Next
-        m_error = False
 
         'kontrola validity args
 
