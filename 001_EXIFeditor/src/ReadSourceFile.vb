@@ -39,9 +39,10 @@ Public Class ReadSourceFile
         Try
             fs = New FileStream(SourceFile, FileMode.Open)
             Filelist = CType(formatter.Deserialize(fs), ArrayList)
-            fs.Close()
         Catch ex As Exception
 
+        Finally
+            If Not fs Is Nothing Then fs.Close()
         End Try
         Return Filelist
     End Function
@@ -68,9 +69,9 @@ Public Class ReadSourceFile
                 Next
                 Do
                     Console.Write(String.Format("Enter number [1..{0}]: ", xNode.ChildNodes.Count))
-                    ConsoleKey = Console.ReadKey
-                    Console.WriteLine()
-                    selectedNumber = CInt(Char.GetNumericValue(ConsoleKey.KeyChar))
+                    Dim answer As String = Console.ReadLine()
+                    If answer Is Nothing Then Throw New EndOfStreamException()
+                    If Not Integer.TryParse(answer.Trim(), selectedNumber) Then selectedNumber = 0
                 Loop While Not (selectedNumber > 0 And selectedNumber < photoCount)
                 selectedFN = xNode.ChildNodes(selectedNumber - 1).Attributes("filename").Value
             Else
@@ -96,7 +97,8 @@ Public Class ReadSourceFile
             End If
             Console.WriteLine(String.Format("Loading done, total {0} modifications was loaded, applying to photo(s)...", Filelist.Count))
         Catch ex As Exception
-
+            Console.WriteLine("Error reading source file: " & ex.Message)
+            Filelist.Clear()
         End Try
         Return Filelist
     End Function
