@@ -236,7 +236,7 @@ Public Class AF_macros
             ' text unchanged.
             If mFilename = "" And Not mkrTyp = TypMakra.DateTyp Then Return MacroName
 
-            tmpHfilename = New System.IO.FileInfo(mFilename)
+            If mFilename <> "" Then tmpHfilename = New System.IO.FileInfo(mFilename)
 
             ' Metadata is read only for EXIF macros, and read again for each EXIF macro found in
             ' the text.
