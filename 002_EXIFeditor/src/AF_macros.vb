@@ -379,7 +379,7 @@ Public Class CreateIcon
         Dim ptr As IntPtr = System.Runtime.InteropServices.Marshal.AllocHGlobal(System.Runtime.InteropServices.Marshal.SizeOf(tmp))
         System.Runtime.InteropServices.Marshal.StructureToPtr(tmp, ptr, True)
         Dim cursorPtr As IntPtr = CreateIconIndirect(ptr)
-        DestroyIcon(ptr)
+        System.Runtime.InteropServices.Marshal.FreeHGlobal(ptr)
 
         ' The icon keeps its own copies of the bitmaps, so these handles can be deleted once
         ' CreateIconIndirect has returned.
