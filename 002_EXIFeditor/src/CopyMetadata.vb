@@ -178,6 +178,10 @@ Public Class CopyMetadata
         ' so the aspect ratio is not kept. The grayscale copy is made from this thumbnail, not
         ' from the original.
         tmp_NP_TN = tmp_NP_Original.GetThumbnailImage(320, 240, Nothing, Nothing)
+        Me.PictureBox1.Image = Nothing
+        If Me.NacteneObrazky.Levy_Original IsNot Nothing Then Me.NacteneObrazky.Levy_Original.Dispose()
+        If Me.NacteneObrazky.Levy_TN IsNot Nothing Then Me.NacteneObrazky.Levy_TN.Dispose()
+        If Me.NacteneObrazky.Levy_TN_BW IsNot Nothing Then Me.NacteneObrazky.Levy_TN_BW.Dispose()
         Me.NacteneObrazky.Levy_Original = tmp_NP_Original
         Me.NacteneObrazky.Levy_TN = tmp_NP_TN
         Me.NacteneObrazky.Levy_TN_BW = funkce.ConvertToGrayscale(tmp_NP_TN)
@@ -202,6 +206,10 @@ Public Class CopyMetadata
         'navzorkovani
         tmp_NP_Original = funkce.GetBitmap(ofd.FileName)
         tmp_NP_TN = tmp_NP_Original.GetThumbnailImage(320, 240, Nothing, Nothing)
+        Me.PictureBox2.Image = Nothing
+        If Me.NacteneObrazky.Pravy_Original IsNot Nothing Then Me.NacteneObrazky.Pravy_Original.Dispose()
+        If Me.NacteneObrazky.Pravy_TN IsNot Nothing Then Me.NacteneObrazky.Pravy_TN.Dispose()
+        If Me.NacteneObrazky.Pravy_TN_BW IsNot Nothing Then Me.NacteneObrazky.Pravy_TN_BW.Dispose()
         Me.NacteneObrazky.Pravy_Original = tmp_NP_Original
         Me.NacteneObrazky.Pravy_TN = tmp_NP_TN
         Me.NacteneObrazky.Pravy_TN_BW = funkce.ConvertToGrayscale(tmp_NP_TN)
