@@ -16,7 +16,7 @@ Public Class Metadata
     ''' </summary>
     Private MData As New System.Collections.Hashtable
     ''' <summary>
-    ''' Padding in bytes requested for the IFD, Exif and XMP blocks of each saved non-PNG frame.
+    ''' Padding in bytes requested for the IFD, Exif and XMP blocks of each saved JPEG frame.
     ''' </summary>
     Private Const MetadataPaddingSize As UInt32 = 2048
     Public Enum TypSouboruEnum
@@ -116,13 +116,13 @@ Public Class Metadata
 
     Public ReadOnly Property EXIFMake() As String
         Get
-            Return MData.Item(EXIF_MakeName).ToString()
+            Return GetEXIFMake(MData)
         End Get
     End Property
 
     Public ReadOnly Property EXIFModel() As String
         Get
-            Return MData.Item(EXIF_ModelName).ToString()
+            Return GetEXIFModel(MData)
         End Get
     End Property
 
@@ -365,6 +365,7 @@ Public Class Metadata
 
             bmMetadata = GetMetadata(myStream)
         Catch ex As Exception
+            If Not myStream Is Nothing Then myStream.Close()
             bmMetadata = Nothing
         End Try
     End Sub
@@ -1128,7 +1129,7 @@ Public Class Metadata
             gpsr.GPSLongitude = GetGPSDouble(oRecGSPinfo.Value)
 
             oRecGSPinfo = MD.Item(EXIF_GPSAltitude)
-            gpsr.GPSAltitude = GetGPSDouble(oRecGSPinfo.Value)
+            gpsr.GPSAltitude = GetRationalDouble(oRecGSPinfo.Value)
 
             oRecGSPinfo = MD.Item(EXIF_GPSAltitudeRef)
             gpsr.GPSAltitudeRef = CStr(oRecGSPinfo.Value)
@@ -1297,8 +1298,8 @@ Public Class Metadata
                 bmMetadata = CType(bf.Metadata.Clone, BitmapMetadata)
                 If Not bf Is Nothing And Not bf.Metadata Is Nothing Then
 
-                    ' PNG frames get no padding queries.
-                    If Not GetFileType = TypSouboruEnum.PNG Then
+                    ' Only JPEG frames get padding queries.
+                    If GetFileType = TypSouboruEnum.JPEG Then
                         bmMetadata.SetQuery("/app1/ifd/PaddingSchema:Padding", MetadataPaddingSize) 'IFD Metadata
                         bmMetadata.SetQuery("/app1/ifd/exif/PaddingSchema:Padding", MetadataPaddingSize) ' Exif Metadata
                         bmMetadata.SetQuery("/xmp/PaddingSchema:Padding", MetadataPaddingSize) ' XMP Metadata
@@ -1384,12 +1385,15 @@ Public Class Metadata
                 log = UlozitSoubor(FS_temp_file, myFilename, MEcmd, DestinationPath)
                 mdrl.Add(log)
             Catch ex As Exception
+                FS_Source.Close()
+                If Not TempFile Is Nothing Then TempFile.Close()
                 log = New Log() With {.operace = MDxml.Get_MessagesByID(64, ""), .ikona = log_ikona.Varovani, .isSaveAction = True, _
                              .vysledek = String.Format(MDxml.Get_MessagesByID(30, ""), ex.Message)}
                 mdrl.Add(log)
             End Try
 
         Catch ex As Exception ' chyba otevreni
+            FS_Source.Close()
             log.operace = "?" : log.ikona = log_ikona.Varovani
             log.vysledek = String.Format(MDxml.Get_MessagesByID(174, ""), ex.Message)
             mdrl.Add(log)
@@ -1547,7 +1551,7 @@ Public Class Metadata
     ''' <summary>
     ''' Copies the original beside itself as name + message 24 text + "_" + a 14-digit
     ''' yyyyMMddHHmmss timestamp + extension. A backup made in the same second is overwritten, and a
-    ''' failed copy is ignored.
+    ''' failed copy is thrown on to UlozitSoubor, which logs it and leaves the original untouched.
     ''' </summary>
     Private Sub VytvoritZalohu(ByVal OriginalFilename As String)
         Dim Chyba As String = ""
@@ -1561,6 +1565,7 @@ Public Class Metadata
         Try
             System.IO.File.Copy(S, Outpath, True)
         Catch ex As Exception
+            Throw
         End Try
 
         Outpath = "" : S = ""
@@ -1663,6 +1668,10 @@ Public Class Metadata
             End If
 
         Catch ex As Exception
+        Finally
+            If Not myStream Is Nothing Then myStream.Close()
+            If Not gr Is Nothing Then gr.Dispose()
+            If Not oldbmp Is Nothing Then oldbmp.Dispose()
         End Try
         Return uj
     End Function
