@@ -33,7 +33,14 @@ Friend Class EditModification
         End If
         ' A new PopisZmen is built rather than the old one changed. Tag, name, type and old value
         ' carry over; only the new value and the mask come from the dialog.
-        mPZ = New PopisZmen(mPZ.Tag, mPZ.Nazev, mPZ.Type, mPZ.StaraHodnota, GetNewValue(), AF)
+        Dim newValue As Object
+        Try
+            newValue = GetNewValue()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
+        End Try
+        mPZ = New PopisZmen(mPZ.Tag, mPZ.Nazev, mPZ.Type, mPZ.StaraHodnota, newValue, AF)
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
@@ -45,8 +52,8 @@ Friend Class EditModification
     Private Function GetNewValue() As Object
         Dim result As Object = Nothing
 
-        ' Any exception while reading or converting the editor is swallowed, so the new value
-        ' becomes Nothing.
+        ' An exception while reading or converting the editor is swallowed, giving Nothing, only
+        ' when the change has no new value; otherwise it is passed on to the caller.
         Try
 
             Select Case editMode
@@ -65,6 +72,7 @@ Friend Class EditModification
                     result = Metadata.GetCommentArray(editControl_tb.Text)
             End Select
         Catch ex As Exception
+            If Not mPZ.NovaHodnota Is Nothing Then Throw
         End Try
 
         Return result
@@ -77,7 +85,8 @@ Friend Class EditModification
     End Sub
 
     Private Sub GlassButton3_Click(sender As Object, e As EventArgs) Handles GlassButton3.Click
-        With New OpenAdvancedFeatures
+        Using dlg As New OpenAdvancedFeatures
+        With dlg
             .Maska = TextBox6.Text
 
             ' Only date and string types pick a mode; other types leave the dialog's default mode.
@@ -93,6 +102,7 @@ Friend Class EditModification
             If Not .ShowDialog() = Windows.Forms.DialogResult.OK Then Return
             TextBox6.Text = .Hodnota
         End With
+        End Using
     End Sub
 
     Private Sub EditModification_Load(sender As Object, e As EventArgs) Handles Me.Load
@@ -227,7 +237,7 @@ Friend Class EditModification
                         .Text = Metadata.GetStringValue(MDR)
                         ToolTip1.SetToolTip(editControl_btn, My.Resources.EXIFeditor.ByteEditor_btn)
                     End With
-                    editControl_btn.Enabled = AFisON
+                    editControl_btn.Enabled = Not AFisON
 
                 Case Metadata.T_Undefined
                     editControl_tb = New TextBox()
@@ -243,10 +253,19 @@ Friend Class EditModification
                         .TextAlign = HorizontalAlignment.Right
                     End With
 
-                    editControl_tb.ReadOnly = AFisON
             End Select
 
         Catch ex As Exception
+            For Each c As Control In New Control() {editControl_dtp, editControl_tb, editControl_btn}
+                If Not c Is Nothing Then
+                    ParentControl.Controls.Remove(c)
+                    c.Dispose()
+                End If
+            Next
+            editControl_dtp = Nothing
+            editControl_tb = Nothing
+            editControl_btn = Nothing
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
