@@ -197,8 +197,8 @@ Public Class ExportImportWizard
                         ' Mode and option are chosen by control name, so renaming these buttons in
                         ' the designer breaks the selection.
                         Select Case b.Name.ToLower.Trim
-                            Case "export_btn" : Rezim = MujRezim.Export
-                            Case "import_btn" : Rezim = MujRezim.Import
+                            Case "export_btn" : Rezim = MujRezim.Export : MojeOption = MyOptions.Nevybrano
+                            Case "import_btn" : Rezim = MujRezim.Import : MojeOption = MyOptions.Nevybrano
                         End Select
                         ' The same two option buttons mean different options depending on Rezim,
                         ' so Rezim must be set before page 4.
@@ -520,20 +520,21 @@ Public Class ExportImportWizard
         ' A new table is made on each call, so entries from a previously opened file are never
         ' kept.
         soubory_v_XML = New Hashtable
+        import_XML_is_OK = False
         Try
             xdoc = New XmlDocument()
             xdoc.Load(ExportImportSoubor)
             xnod_root = xdoc.SelectSingleNode(My.Settings.XML_export_root_title)
             If xnod_root Is Nothing Then
                 descr.Text = MDXML.Get_MessagesByID(49, "")
+                Wizard1.NextEnabled = False
                 xdoc = Nothing
                 Exit Sub
             End If
             ' načítám hlavičku XML  (verze a datum exportu)
             GetXMLHeaderData()
-            ' When the header cannot be read, verze_v_XML keeps its earlier value. If that value
-            ' is 0, no file entries are read.
-            If verze_v_XML = 0 Then Exit Sub
+            ' When the header cannot be read, verze_v_XML is 0 and no file entries are read.
+            If verze_v_XML = 0 Then Wizard1.NextEnabled = False : Exit Sub
             soubory_v_XML.Clear()
             For Each xnod_file In xnod_root.ChildNodes
                 seznam_tagu = New ArrayList
@@ -568,6 +569,7 @@ Public Class ExportImportWizard
         Dim DataOK As Integer = 0
         Dim xnod_root As XmlNode = Nothing
 
+        verze_v_XML = 0
         Try
             xnod_root = xdoc.SelectSingleNode(My.Settings.XML_export_root_title)
             ' A non-numeric version makes CInt throw. The Catch then shows message 59, and
@@ -617,7 +619,7 @@ Public Class ExportImportWizard
         sw = New StreamWriter(ExportImportSoubor, False, System.Text.Encoding.Default)
         citac_OK = 0
         citac_Error = 0
-        For Each fotka As String In funkce.SeznamFotek
+        For Each fotka As String In vybrane_soubory
             Try
                 MD = New EXIFeditor.Metadata(fotka)
                 MD.ReadAllMetadata()
@@ -661,9 +663,10 @@ Public Class ExportImportWizard
         Dim MD_hash As Hashtable
         Dim EXIF_tag As New EXIFeditor.Metadata.MD_row
         ' The target file is created, or overwritten, as UTF-8 as soon as the writer is built.
-        Dim xmlWriter As New XmlTextWriter(ExportImportSoubor, Encoding.UTF8)
+        Dim xmlWriter As XmlTextWriter = Nothing
 
         Try
+            xmlWriter = New XmlTextWriter(ExportImportSoubor, Encoding.UTF8)
             With xmlWriter
                 .Formatting = Formatting.Indented
                 .Indentation = 4
@@ -673,7 +676,7 @@ Public Class ExportImportWizard
                 .WriteStartElement(My.Settings.XML_export_root_title)
                 .WriteAttributeString("version", My.Settings.XML_export_version)
                 .WriteAttributeString("ExportDate", Now.ToString("yyyy-MM-dd HH:mm:ss"))
-                For Each fotka As String In funkce.SeznamFotek
+                For Each fotka As String In vybrane_soubory
                     MD = New EXIFeditor.Metadata(fotka)
                     EXIF_tag = New EXIFeditor.Metadata.MD_row
                     MD_hash = New Hashtable
@@ -707,6 +710,8 @@ Public Class ExportImportWizard
                 .Close()
             End With
         Catch ex As Exception
+            ZobrazVysledek(ExportImportSoubor, ex.Message)
+            If xmlWriter IsNot Nothing Then xmlWriter.Close()
         End Try
     End Sub
 
@@ -721,6 +726,7 @@ Public Class ExportImportWizard
             ' Targets are the paths stored in the XML, not the page-3 list, so each file must
             ' still exist at its exported path.
             For Each souborQ As String In soubory_v_XML.Keys
+                Try
                 MD = New EXIFeditor.Metadata(souborQ)
                 MD.ReadAllMetadata()
                 TagsUE = New ArrayList
@@ -735,9 +741,12 @@ Public Class ExportImportWizard
                 Next
                 resultTag = MD.ZapsatBezRekomprese(TagsUE, True, "", "", System.Windows.Media.Imaging.TiffCompressOption.None)
                 ZobrazVysledek(souborQ, resultTag)
+                Catch ex As Exception
+                    ZobrazVysledek(souborQ, ex.Message)
+                End Try
             Next
-            ' An exception on any file ends the whole import. Later files are not written and get
-            ' no node.
+            ' An exception on one file is shown in its node, and the remaining files are still
+            ' written.
             Exit Sub
         Catch ex As Exception
         End Try
@@ -761,6 +770,7 @@ Public Class ExportImportWizard
             End If
             ' Targets are the photos left on page 3, and the same tags are written to each one.
             For Each f_soubor As String In vybrane_soubory
+                Try
                 MD = New EXIFeditor.Metadata(f_soubor)
                 MD.ReadAllMetadata()
                 TagsUE = New ArrayList
@@ -772,8 +782,11 @@ Public Class ExportImportWizard
                 Next
                 resultTag = MD.ZapsatBezRekomprese(TagsUE, True, "", "", System.Windows.Media.Imaging.TiffCompressOption.None)
                 ZobrazVysledek(f_soubor, resultTag)
+                Catch ex As Exception
+                    ZobrazVysledek(f_soubor, ex.Message)
+                End Try
             Next
-            ' An exception on any file ends the run, and later files get no result node.
+            ' An exception on one file is shown in its node, and later files are still written.
             Exit Sub
         Catch ex As Exception
         End Try
