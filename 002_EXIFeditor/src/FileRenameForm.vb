@@ -38,7 +38,7 @@ Public Class FileRenameForm
 
 			TextBox2.Text = m_maska
 
-			TextBox2.SelectionStart = TextBox2.Text.Length - 1
+			TextBox2.SelectionStart = TextBox2.Text.Length
 
 			ZmenaNahledu()
 
@@ -106,9 +106,9 @@ Public Class FileRenameForm
 	End Sub
 
 	Private Sub ToolStripButton1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton1.Click
-		' Contains searches the whole joined string, so a mask found anywhere inside a stored
-		' entry is not appended again.
-		If Not My.Settings.FileRenameRecentMask.Contains(m_maska) Then
+		' The stored entries are compared one by one, so a mask equal to a stored entry is not
+		' appended again.
+		If Array.IndexOf(My.Settings.FileRenameRecentMask.Split(Chr(9)), m_maska) < 0 Then
 			My.Settings.FileRenameRecentMask &= Chr(9) & m_maska
 		End If
 		My.Settings.Save()
