@@ -53,6 +53,7 @@ Public Class FillInfoHTML
             ret = GetTempFilename(".html")
             My.Computer.FileSystem.WriteAllText(ret, report, False)
         Catch ex As Exception
+            ret = ""
 
         End Try
 
@@ -76,6 +77,7 @@ Public Class FillInfoHTML
             'picture
             img_header = System.Drawing.Image.FromFile(my_filename)
             ret = ret.Replace("%PICTURESIZE%", String.Format("{0}x{1} pixels, {2} dpi", img_header.Width, img_header.Height, img_header.VerticalResolution))
+            img_header.Dispose()
             img_header = Nothing
 
         Catch ex As Exception
@@ -118,10 +120,10 @@ Public Class FillInfoHTML
             For Each m As MD_row In my_MD.Values
                 If m.TagClass.ToUpper = txt Then
                     ret &= "<tr>"
-                    ret &= String.Format("<td class=""bunka"" title=""{1}"">{0}</td>", m.Tag, m.Description)
-                    ret &= String.Format("<td class=""bunka"" >{0}</td>", m.Name)
-                    ret &= String.Format("<td class=""bunka"" >{0}</td>", m.Type)
-                    ret &= String.Format("<td class=""bunka"" >{0}</td>", GetStringValue(m))
+                    ret &= String.Format("<td class=""bunka"" title=""{1}"">{0}</td>", HtmlText(m.Tag), HtmlText(m.Description))
+                    ret &= String.Format("<td class=""bunka"" >{0}</td>", HtmlText(m.Name))
+                    ret &= String.Format("<td class=""bunka"" >{0}</td>", HtmlText(m.Type))
+                    ret &= String.Format("<td class=""bunka"" >{0}</td>", HtmlText(GetStringValue(m)))
                     ret &= "</tr>"
                     pocet += 1
                 End If
@@ -137,6 +139,10 @@ Public Class FillInfoHTML
         vysl.HTML = ret
         vysl.Pocet = pocet
         Return vysl
+    End Function
+
+    Private Function HtmlText(ByVal v As Object) As String
+        Return System.Net.WebUtility.HtmlEncode(Convert.ToString(v))
     End Function
 
     Private Structure Vysledky
@@ -172,7 +178,9 @@ Public Class FillInfoHTML
 
             Case ".HTML"
                 'HTML
-                IO.File.Copy(CreateReport, sw.FileName, True)
+                Dim rep As String = CreateReport()
+                If rep = "" Then Exit Sub
+                IO.File.Copy(rep, sw.FileName, True)
 
             Case ".XML"
                 'XML
