@@ -207,7 +207,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ShowInBrowserToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ShowInBrowserToolStripMenuItem.Click
-        System.Diagnostics.Process.Start(GetPosition)
+        Dim url As String = GetPosition()
+        If url <> "" Then System.Diagnostics.Process.Start(url)
     End Sub
 
     ''' <summary>
@@ -291,8 +292,8 @@ Partial Public Class Form1
 
 
         Try
-            ' GetTempFileName is called only to find the user's temp folder.
-            UserTempFolder = Path.GetDirectoryName(Path.GetTempFileName)
+            ' GetTempPath gives the user's temp folder.
+            UserTempFolder = Path.GetTempPath
 
             ' Deletes every file in the temp folder whose name starts with the product name.
             For Each tempFile As String In Directory.GetFiles(UserTempFolder, My.Application.Info.ProductName & "*")
