@@ -46,12 +46,14 @@ Partial Public Class Form1
             FileNameWithoutPath = FileName
         End If
 
-        ' Vybrat polozku v seznamu podle nazvu souboru bez cesty
-        FileNameWithoutPath = Path.GetFileName(FileNameWithoutPath)
-        ' FindString returns the first item whose display name starts with this text, ignoring
-        ' case. Files with the same name in different folders resolve to the first one. A result
+        ' Vybrat polozku v seznamu podle plne cesty souboru
+        ' The item whose full path in Hodnota equals the opened file is selected. A result
         ' of -1 clears the selection.
-        index = filelist.FindString(FileNameWithoutPath)
+        index = -1
+        For i As Integer = 0 To filelist.Items.Count - 1
+            If CType(filelist.Items(i), ComboboxItem_ex).Hodnota = FileNameWithoutPath Then index = i
+        Next
+        FileNameWithoutPath = Path.GetFileName(FileNameWithoutPath)
         filelist.SelectedIndex = index
 
         ' Navigation and remove commands are enabled only while the list has entries.
@@ -119,8 +121,8 @@ Partial Public Class Form1
 
             ' Passed on as PouzeProCteni. It is true for a T_Undefined tag when
             ' EditUnspecifiedAsByte is off, or when the value is a nested BitmapMetadata.
-            ' CreateSetEditControl uses it as Enabled for the date picker and byte button, and as
-            ' ReadOnly for text boxes.
+            ' CreateSetEditControl uses its negation as Enabled for the date picker and byte button,
+            ' and uses it as ReadOnly for text boxes.
             jeEditovatelny = (objMD.Type.Equals(Metadata.T_Undefined) And Not My.Settings.EditUnspecifiedAsByte) Or jeBitmapneEditovatelny
 
 
@@ -153,10 +155,10 @@ Partial Public Class Form1
             AdvFeatures_RefreshDesign(Not objMD.AdvancedFeatures Is Nothing)
 
             Add2QueueBtn.Visible = True
+            StatusBar.Text = ""
         Catch ex As Exception
             StatusBar.Text = ex.Message
         End Try
-        StatusBar.Text = ""
     End Sub
 
     Private Sub CreateSetEditControl(ByVal ParentControl As Control, ByVal MDR As Metadata.MD_row, ByVal NovaHodnota As Object, ByVal MyLocation As Point, ByVal MySize As Size, ByVal PouzeProCteni As Boolean)
@@ -165,6 +167,9 @@ Partial Public Class Form1
             If editControl_dtp IsNot Nothing Then ParentControl.Controls.Remove(editControl_dtp)
             If editControl_tb IsNot Nothing Then ParentControl.Controls.Remove(editControl_tb)
             If editControl_btn IsNot Nothing Then ParentControl.Controls.Remove(editControl_btn)
+            If editControl_dtp IsNot Nothing Then editControl_dtp.Dispose()
+            If editControl_tb IsNot Nothing Then editControl_tb.Dispose()
+            If editControl_btn IsNot Nothing Then editControl_btn.Dispose()
             editControl_btn = Nothing
             editControl_dtp = Nothing
             editControl_tb = Nothing
@@ -188,14 +193,14 @@ Partial Public Class Form1
                         .CustomFormat = "yyyy:MM:dd HH:mm:ss"
                         .Format = DateTimePickerFormat.Custom
                         If MDR.ValueNew Is Nothing Then
-                            ' If CDate fails, the Catch below ends the method silently. The picker
-                            ' is already on the parent by then.
+                            ' If CDate fails, the Catch below hides the queue button and passes the
+                            ' error on. The picker is already on the parent by then.
                             .Value = CDate(MDR.Value)
                         Else
                             .Value = CDate(MDR.ValueNew)
                         End If
                     End With
-                    editControl_dtp.Enabled = PouzeProCteni
+                    editControl_dtp.Enabled = Not PouzeProCteni
 
                 Case Metadata.T_String, Metadata.T_Short, Metadata.T_Long, Metadata.T_Rational, Metadata.T_SRational, Metadata.T_GPSRational, Metadata.T_Comment
                     Select Case MDR.Type
@@ -249,7 +254,7 @@ Partial Public Class Form1
                         ToolTip1.SetToolTip(editControl_btn, My.Resources.EXIFeditor.ByteEditor_btn)
                     End With
                     AddHandler editControl_btn.Click, AddressOf editControl_btn_Click
-                    editControl_btn.Enabled = PouzeProCteni
+                    editControl_btn.Enabled = Not PouzeProCteni
 
                 Case Metadata.T_Undefined
                     editControl_tb = New TextBox
@@ -266,6 +271,8 @@ Partial Public Class Form1
                     editControl_tb.ReadOnly = PouzeProCteni
             End Select
         Catch ex As Exception
+            Add2QueueBtn.Visible = False
+            Throw
         End Try
     End Sub
 
@@ -313,9 +320,9 @@ Partial Public Class Form1
             If My.Settings.AF_date_apply_to_all And objMD.Type = Metadata.T_Date Then
                 'zmena se aplikuje na vsechny datumove tagy
                 For Each radek As MDXMLclass.metadataRow In Metadata.GetDatumoveTagy(MDXML.GetMetadataDatatable)
-                    index = TagVSeznamuZmen(radek.TagName)
                     For Each md As Metadata.MD_row In MData.Values
                         If md.Name = radek.TagName Then
+                            index = TagVSeznamuZmen(md.Tag)
                             ' The change is labelled TagClass.Name, and each row's own stored
                             ' value is kept as the old value.
                             zmena = New PopisZmen(md.Tag, md.TagClass & "." & md.Name, md.Type, md.Value, GetNewValue(md.TagClass), objMD.AdvancedFeatures)
@@ -355,7 +362,7 @@ Partial Public Class Form1
             ' XMP tags get their value as text, with dates as "yyyy-MM-dd". Other tag classes get
             ' typed values from the edit control. If the text fails to convert (for example
             ' "70000" for a short, or letters for a long), the Catch puts the message in the
-            ' status bar and Nothing is returned.
+            ' status bar and passes the error on to the caller.
             If TagClass.Trim.ToUpper = "XMP" Then
                 Select Case editMode
                     Case EditovaciMod.DatumEdit
@@ -396,6 +403,7 @@ Partial Public Class Form1
             End If
         Catch ex As Exception
             StatusBar.Text = ex.Message
+            Throw
         End Try
         Return hodnota
     End Function
