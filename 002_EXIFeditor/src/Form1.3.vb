@@ -319,9 +319,8 @@ Partial Public Class Form1
 
         With form
             .PictureFiles = funkce.SeznamFotek
-            ' A file must be selected in filelist; otherwise reading Hodnota from the cast item
-            ' fails.
-            .SelectedPicture = DirectCast(filelist.SelectedItem, ComboboxItem_ex).Hodnota
+            ' With no file selected in filelist, the dialog starts on the first photo.
+            If filelist.SelectedItem IsNot Nothing Then .SelectedPicture = DirectCast(filelist.SelectedItem, ComboboxItem_ex).Hodnota
             ' The dialog gets a shallow copy of the queue, so its list edits reach the queue only
             ' through the copy-back below.
             .SeznamZmen = CType(funkce.SeznamZmen.Clone, ArrayList)
