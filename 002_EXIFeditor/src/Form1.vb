@@ -156,10 +156,10 @@ Partial Public Class Form1
             af_btn.Enabled = maji_povolene_hodnoty
             AdvFeatures_RefreshDesign(Not IsNothing(mdr.AdvancedFeatures))
             Add2QueueBtn.Visible = True
+            StatusBar.Text = ""
         Catch ex As Exception
             StatusBar.Text = ex.Message
         End Try
-        StatusBar.Text = ""
     End Sub
 
     ''' <summary>
@@ -230,7 +230,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' XMP values stay mostly as text: dates become "yyyy-MM-dd" and numbers keep their raw text.
     ''' Other classes are converted. CULng and CUShort throw on text that is not a number or is out
-    ''' of range (e.g. 70000 for Short). The error goes to the status bar and Nothing is returned.
+    ''' of range (e.g. 70000 for Short). The error goes to the status bar and is thrown again.
     ''' </summary>
     Private Function GetNewValue(TagClass As String) As Object
         Dim edit_control As Object
@@ -288,6 +288,7 @@ Partial Public Class Form1
             End If
         Catch ex As Exception
             StatusBar.Text = ex.Message
+            Throw
         End Try
 
         Return NewValue
