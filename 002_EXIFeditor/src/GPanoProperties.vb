@@ -1,4 +1,5 @@
 Imports System.ComponentModel
+Imports System.Globalization
 
 ''' <summary>
 ''' Panorama and GPS values of one photo, shown in a property grid and turned into a list of tag
@@ -436,22 +437,22 @@ Public Class GPanoProperties
     Dim SeznamID() As Integer = {130, 131, 132, 133, 449, 450, 451, 452, 464, 465, 466, 467, 468, 469, 453, 454, 455, 456, 457, 458, 459, 460, 461, 462, 463}
 
     ''' <summary>
-    ''' Builds one change entry per ID in SeznamID. An exception in any lookup stops the loop and is
-    ''' swallowed. The caller then gets only the entries built so far: if the lookup for 449 fails,
-    ''' the list holds just the four GPS entries.
+    ''' Builds one change entry per ID in SeznamID. An exception in any lookup skips only that ID and
+    ''' is swallowed. The caller then gets the entries for all other IDs: if the lookup for 449 fails,
+    ''' the list lacks just that entry.
     ''' </summary>
     Public Function GetAllPZ() As ArrayList
         Dim arr As New ArrayList
         Dim ID As Integer
-        Try
-            ' ID is declared outside the loop, so after an exception it still holds the ID that
-            ' failed.
-            For Each ID In SeznamID
+        ' ID is declared outside the loop, so after an exception it still holds the ID that
+        ' failed.
+        For Each ID In SeznamID
+            Try
                 arr.Add(GetPZByID(DirectCast(ID, GPanoEnum)))
-            Next
-        Catch ex As Exception
+            Catch ex As Exception
 
-        End Try
+            End Try
+        Next
         Return arr
     End Function
     ''' <summary>
@@ -463,7 +464,7 @@ Public Class GPanoProperties
         Dim MDXMLpopis As MDXMLclass.metadataRow
         Dim neco As Object
         ' Takes the first matching row. An ID with no row throws here, before the Select runs, and
-        ' that ends GetAllPZ's loop.
+        ' GetAllPZ then skips that ID.
         MDXMLpopis = funkce.MDXML.Get_Metadata_DataByID(CInt(ID))(0)
         popis = Nothing
         ' An ID that matches no Case below keeps this Nothing, and an entry with a Nothing value
@@ -475,8 +476,8 @@ Public Class GPanoProperties
                 ' when they were never set.
                 neco = CaptureSoftware
             Case GPanoEnum.CroppedAreaImageHeightPixels
-                ' Numbers and Booleans are sent as text. Decimal ToString follows the current
-                ' culture (12.5 may become "12,5"), and Boolean gives "True"/"False".
+                ' Numbers and Booleans are sent as text. Angles are formatted with the invariant
+                ' culture (12.5 stays "12.5"), and Boolean gives "True"/"False".
                 neco = CroppedAreaImageHeightPixels.ToString
             Case GPanoEnum.CroppedAreaImageWidthPixels
                 neco = CroppedAreaImageWidthPixels.ToString
@@ -505,21 +506,21 @@ Public Class GPanoProperties
             Case GPanoEnum.GPSLongitudeRef
                 neco = GPSLongitudeRef
             Case GPanoEnum.InitialHorizontalFOVDegrees
-                neco = InitialHorizontalFOVDegrees.ToString
+                neco = InitialHorizontalFOVDegrees.ToString(CultureInfo.InvariantCulture)
             Case GPanoEnum.InitialViewHeadingDegrees
-                neco = InitialViewHeadingDegrees.ToString
+                neco = InitialViewHeadingDegrees.ToString(CultureInfo.InvariantCulture)
             Case GPanoEnum.InitialViewPitchDegrees
-                neco = InitialViewPitchDegrees.ToString
+                neco = InitialViewPitchDegrees.ToString(CultureInfo.InvariantCulture)
             Case GPanoEnum.InitialViewRollDegrees
-                neco = InitialViewRollDegrees.ToString
+                neco = InitialViewRollDegrees.ToString(CultureInfo.InvariantCulture)
             Case GPanoEnum.LastPhotoDate
                 neco = LastPhotoDate
             Case GPanoEnum.PoseHeadingDegrees
-                neco = PoseHeadingDegrees.ToString
+                neco = PoseHeadingDegrees.ToString(CultureInfo.InvariantCulture)
             Case GPanoEnum.PosePitchDegrees
-                neco = PosePitchDegrees.ToString
+                neco = PosePitchDegrees.ToString(CultureInfo.InvariantCulture)
             Case GPanoEnum.PoseRollDegrees
-                neco = PoseRollDegrees.ToString
+                neco = PoseRollDegrees.ToString(CultureInfo.InvariantCulture)
             Case GPanoEnum.ProjectionType
                 neco = ProjectionType
             Case GPanoEnum.SourcePhotosCount
