@@ -41,9 +41,9 @@ Partial Public Class geotagger
                 status.Image = My.Resources.run16
                 My.Application.DoEvents()
                 Try
-                    If lat <> 0 And lng <> 0 Then
+                    If GetValFromHTML("lat") <> 0 And GetValFromHTML("long") <> 0 Then
                         ' A failed elevation lookup keeps the previous altitude.
-                        alt = GetElevation(lat, lng, CType(1, ElevationModel))
+                        alt = GetElevation(GetValFromHTML("lat"), GetValFromHTML("long"), CType(1, ElevationModel))
                     End If
                 Catch ex As Exception
                 End Try
@@ -153,6 +153,14 @@ Partial Public Class geotagger
                     ' 0.0041667) = 15, so 50° 5' 15" N.
                     min = Math.Floor((CDbl(coord) - tmp1) * 60)
                     sec = Math.Round(3600 * (CDbl(coord) - (tmp1 + min / 60)))
+                    If sec >= 60 Then
+                        sec -= 60
+                        min += 1
+                    End If
+                    If min >= 60 Then
+                        min -= 60
+                        tmp1 += 1
+                    End If
                     ' Slot {4} is the degree sign, placed right after the degrees.
                     GPSval = String.Format("{0}{4} {1}' {2}"" {3}", tmp1, min, sec, h, ChrW(176))
                 Case enumCoordsMode.Dec
@@ -231,13 +239,14 @@ Partial Public Class geotagger
             Threading.Thread.CurrentThread.CurrentCulture = ci
 
             For Each fav As String In My.Settings.geotagger_favorites
-                ' Entries are "name;lat;long". The name must contain no ';' for the fields to line
-                ' up. One malformed entry stops loading the rest, because the catch is outside the
+                ' Entries are "name;lat;long"; the name is all fields but the last two, so it may hold
+                ' a ';'. One malformed entry stops loading the rest, because the catch is outside the
                 ' loop.
-                FavName = fav.Split(";")(0)
+                Dim parts() As String = fav.Split(";"c)
+                FavName = String.Join(";", parts, 0, parts.Length - 2)
                 coord = Nothing
-                coord.Latitude = fav.Split(";")(1)
-                coord.Longitude = fav.Split(";")(2)
+                coord.Latitude = parts(parts.Length - 2)
+                coord.Longitude = parts(parts.Length - 1)
 
                 tb = New ToolStripMenuItem(FavName, My.Resources.kmines, AddressOf NavigateTo)
                 tb.Name = My.Settings.geotagger_favorites_prefix & cnt
