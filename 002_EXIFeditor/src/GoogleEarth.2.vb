@@ -51,7 +51,9 @@ Public Class GoogleEarth
             sw.Close()
 
         Catch ex As Exception
-
+            Return Nothing
+        Finally
+            sw.Close()
         End Try
 
         Return vysledek
@@ -66,12 +68,13 @@ Public Class GoogleEarth
         Dim vysledek As String = Nothing
         Dim zer As ZipEntry = Nothing
         Dim str As IO.FileStream = Nothing
+        Dim zos As ZipOutputStream = Nothing
         Dim KMLfile As String = ""
 
         Try
             vysledek = GetTempFilename(".kmz")
             KMLfile = GetKMLFile(GPS, Comment, MD)
-            Dim zos As New ZipOutputStream(File.Create(vysledek))
+            zos = New ZipOutputStream(File.Create(vysledek))
 
             zos.SetLevel(9)
 
@@ -91,7 +94,10 @@ Public Class GoogleEarth
 
             zos.Close()
         Catch ex As Exception
-
+            Return Nothing
+        Finally
+            If str IsNot Nothing Then str.Close()
+            If zos IsNot Nothing Then zos.Close()
         End Try
 
         Return vysledek
@@ -116,6 +122,7 @@ Public Class GoogleEarth
                 kmzFileName = zf.Name
                 If Path.GetExtension(kmzFileName).ToLower = ".kml" Then Exit For
             Next
+            If Path.GetExtension(kmzFileName).ToLower <> ".kml" Then Return ""
             Dim tempDir As String = Path.GetFullPath(Path.GetTempPath)
             Dim target As String = Path.GetFullPath(Path.Combine(tempDir, kmzFileName))
             If Not target.StartsWith(tempDir, StringComparison.OrdinalIgnoreCase) OrElse target.Length = tempDir.Length Then Return ""
@@ -125,6 +132,8 @@ Public Class GoogleEarth
 
         Catch ex As Exception
 
+        Finally
+            If zip IsNot Nothing Then zip.Close()
         End Try
         Return vysledek
 
@@ -137,7 +146,7 @@ Public Class GoogleEarth
         Dim NewGPS As New EXIFeditor.Metadata.GPS
         Dim KMLfile As String = ""
         Dim arr() As String
-        Dim backup As Globalization.CultureInfo
+        Dim backup As Globalization.CultureInfo = Nothing
         Dim xmlReader As Xml.XmlReader = Nothing
         Dim xmlSettings As Xml.XmlReaderSettings = Nothing
         Dim obsahuje As Boolean = False
@@ -183,7 +192,10 @@ Public Class GoogleEarth
             Threading.Thread.CurrentThread.CurrentCulture = backup
 
         Catch ex As Exception
-
+            Return Nothing
+        Finally
+            If backup IsNot Nothing Then Threading.Thread.CurrentThread.CurrentCulture = backup
+            If xmlReader IsNot Nothing Then xmlReader.Close()
         End Try
 
         Return NewGPS
