@@ -43,7 +43,9 @@ Public Class GoogleEarth
             writer.Close()
 
         Catch ex As Exception
-
+            ret = ""
+        Finally
+            writer.Close()
         End Try
 
         Return ret
@@ -102,6 +104,10 @@ Public Class GoogleEarth
                     Exit For
                 End If
             Next
+            If Path.GetExtension(kml_filename).ToLower <> ".kml" Then
+                ziphelp.Close()
+                Return ret
+            End If
 
             'extrakce na tempdir
             Dim tempDir As String = Path.GetFullPath(Path.GetTempPath)
@@ -184,7 +190,7 @@ Public Class GoogleEarth
 
             If jemnepozicovnik.Length = 3 Then
                 'altitude
-                ret.GPSAltitude = CDbl(jemnepozicovnik(2))
+                ret.GPSAltitude = Math.Abs(CDbl(jemnepozicovnik(2)))
                 If CDbl(jemnepozicovnik(2)) < 0 Then
                     ret.GPSAltitudeRef = 1
                 Else
@@ -196,7 +202,10 @@ Public Class GoogleEarth
             System.Threading.Thread.CurrentThread.CurrentCulture = thr_curr
 
         Catch ex As Exception
-
+            ret = Nothing
+        Finally
+            If xmlRead IsNot Nothing Then xmlRead.Close()
+            If thr_curr IsNot Nothing Then System.Threading.Thread.CurrentThread.CurrentCulture = thr_curr
         End Try
 
         Return ret
