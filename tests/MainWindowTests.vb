@@ -181,16 +181,21 @@ Public Class MainWindowTests
             f.filelist.SelectedIndex = 0
             WritePhoto(fn, 320, 200)
             Dim shownImage As Size
+            Dim openAfterKey As Boolean
             Dim seen = Answer(Sub(d)
                                   ' a window manager activates the new window; Activated loads the picture
                                   d.GetType.GetMethod("OnActivated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(d, {EventArgs.Empty})
                                   Dim pict = DirectCast(d, LargePreview).pict.Image
                                   If pict IsNot Nothing Then shownImage = pict.Size
-                                  d.Close()
+                                  ' only Esc closes the preview
+                                  d.GetType.GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(d, {New KeyPressEventArgs("a"c)})
+                                  openAfterKey = d.Visible And Not d.IsDisposed
+                                  If Not d.IsDisposed Then d.Close()
                               End Sub)
             f.ToolStripButton14.PerformClick()
             Assert.Equal({"LargePreview: Preview"}, seen)
             Assert.Equal(New Size(320, 200), shownImage)
+            Assert.True(openAfterKey)
         End Using
     End Sub
 

@@ -66,7 +66,7 @@ Public Class LargePreview
     End Sub
 
     Private Sub LargePreview_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
-        If Char.IsControl(Chr(27)) Then
+        If e.KeyChar = Chr(27) Then
 
             If my_NoDispose = True Then
                 Me.Visible = False
@@ -111,13 +111,13 @@ Public Class LargePreview
         If (im.Height > newHeight) Or (im.Width > W) Then
             'first check which is larger - width or height
             If im.Width > im.Height Then
-                ' Scale comes from height only: a 3000x2000 image into height 1200 gives 1.667, so
-                ' the form is 1750x1150 after the 50 pixel margin.
-                pProp = im.Height / newHeight
+                ' Scale uses the larger of the width and height ratios: a 3000x2000 image into 1920x1200
+                ' gives 1.667, so the form is 1750x1150 after the 50 pixel margin.
+                pProp = Math.Max(im.Width / W, im.Height / newHeight)
                 Me.Height = CInt(im.Height / pProp) - 50
                 Me.Width = CInt(im.Width / pProp) - 50
             Else
-                pProp = im.Height / newHeight
+                pProp = Math.Max(im.Width / W, im.Height / newHeight)
                 Me.Height = CInt(im.Height / pProp) - 50
                 Me.Width = CInt(im.Width / pProp) - 50
             End If
@@ -128,8 +128,11 @@ Public Class LargePreview
 
 
         Dim b As Bitmap = New Bitmap(im, Me.Width, Me.Height)
+        im.Dispose()
 
+        Dim oldImage As Image = pict.Image
         pict.Image = b
+        If oldImage IsNot Nothing Then oldImage.Dispose()
 
         If my_ShowOnMouse = True Then
             ' The 50 pixel offset keeps the pointer inside the window when it opens.
