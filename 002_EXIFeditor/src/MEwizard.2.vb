@@ -431,6 +431,7 @@ Public Class MEwizard
                     My.Application.DoEvents()
                     dgv.Refresh()
 
+                    Try
                     'prepare metadata
                     MD_exif = New Metadata(.filename_fullpath, MDXML.GetMetadataDatatable)
                     MD_exif.ReadAllMetadata()
@@ -469,13 +470,19 @@ Public Class MEwizard
                         End With
                     End If
 
+                    Catch exSoubor As Exception
+                        .result = String.Format("error: ({0})", exSoubor.Message)
+                        .status = "finished"
+                        .icon = ImgFailed.GetBuffer()
+                    End Try
+
                     'Refresh
                     dgv.Refresh()
                 End With
             Next
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, TitulekOkna)
         End Try
 
         'Reset GUI
