@@ -441,6 +441,7 @@ Public Class MEwizard
                     ' read and write.
                     My.Application.DoEvents()
                     dgv.Refresh()
+                    Try
                     md = New EXIFeditor.Metadata(.filename_fullpath, MDXML.GetMetadataDatatable)
                     md.ReadAllMetadata()
                     seznamRadku = md.y
@@ -472,6 +473,11 @@ Public Class MEwizard
                         .status = "finished"
                         .icon = ms_error.GetBuffer
                     End If
+                    Catch ex As Exception
+                        .result = String.Format("error: ({0})", ex.Message)
+                        .status = "finished"
+                        .icon = ms_error.GetBuffer
+                    End Try
                     dgv.Refresh()
                 End With
             Next
