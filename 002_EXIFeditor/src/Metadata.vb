@@ -84,12 +84,12 @@ Public Class Metadata
     End Property
     Public ReadOnly Property EXIFMake As String
         Get
-            Return MData(EXIF_MakeName).ToString
+            Return GetEXIFMake(MData)
         End Get
     End Property
     Public ReadOnly Property EXIFModel As String
         Get
-            Return MData(EXIF_ModelName).ToString
+            Return GetEXIFModel(MData)
         End Get
     End Property
     Public ReadOnly Property EXIFDateTime As Date
@@ -213,6 +213,7 @@ Public Class Metadata
             ' ReadAllMetadata then stops.
             Me.bmMetadata = Metadata.GetMetadata(Me.myStream)
         Catch ex As Exception
+            If Me.myStream IsNot Nothing Then Me.myStream.Close()
             Me.bmMetadata = Nothing
         End Try
     End Sub
@@ -972,11 +973,11 @@ Public Class Metadata
     Public Shared Function GetUCS2ByteArray(ByVal value As String) As Byte()
         Dim retval() As Byte = Nothing
         Dim ucs As Encoding = Encoding.Unicode
-        ' Output is little-endian UTF-16 (Encoding.Unicode). An empty string yields an empty
-        ' array, because the following index throws and the exception is caught.
+        ' Output is little-endian UTF-16 (Encoding.Unicode). A two-byte null terminator is
+        ' appended after the text.
         Try
             retval = ucs.GetBytes(value)
-            retval(retval.Length - 2) = 0
+            ReDim Preserve retval(retval.Length + 1)
         Catch ex As Exception
         End Try
 
@@ -1213,11 +1214,11 @@ Public Class Metadata
             For Each Actual_frame In Actual_decoder.Frames
                 ' Decoder frame metadata is frozen in WPF, so a clone is needed before SetQuery or
                 ' RemoveQuery can change it.
-                bmdata = CType(Actual_frame.Metadata.Clone, BitmapMetadata)
                 If Not Actual_frame Is Nothing And Not Actual_frame.Metadata Is Nothing Then
-                    If Not GetFileType = TypSouboruEnum.PNG Then
+                    bmdata = CType(Actual_frame.Metadata.Clone, BitmapMetadata)
+                    If GetFileType = TypSouboruEnum.JPEG Then
                         ' Reserves MetadataPaddingSize bytes of padding in the EXIF, Exif sub-IFD
-                        ' and XMP blocks. PNG gets none.
+                        ' and XMP blocks. TIFF and PNG get none.
                         bmdata.SetQuery("/app1/ifd/PaddingSchema:Padding", MetadataPaddingSize)
                         bmdata.SetQuery("/app1/ifd/exif/PaddingSchema:Padding", MetadataPaddingSize)
                         bmdata.SetQuery("/xmp/PaddingSchema:Padding", MetadataPaddingSize)
@@ -1324,6 +1325,9 @@ Public Class Metadata
             zaznam.ikona = log_ikona.Varovani
             zaznam.vysledek = String.Format(Me.MDxml.Get_MessagesByID(174, ""), ex.Message)
             Me.mLogList.Add(zaznam)
+        Finally
+            myStream.Close()
+            If SaveStream IsNot Nothing Then SaveStream.Close()
         End Try
         Return Me.LogList
     End Function
@@ -1484,7 +1488,7 @@ Public Class Metadata
         Try
             File.Copy(mername, filename, True)
         Catch ex As Exception
-
+            Throw
         End Try
         filename = ""
         mername = ""
@@ -1590,6 +1594,7 @@ Public Class Metadata
                 gr2 = System.Drawing.Graphics.FromImage(obr2)
                 gr2.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBilinear
                 gr2.DrawImage(obrazek, 0, 0, sirka - 1, vyska - 1)
+                obrazek.Dispose()
                 obrazek = obr2
             Else
                 vysledek = CType(v, BitmapMetadataBlob).GetBlobValue()
@@ -1600,6 +1605,9 @@ Public Class Metadata
 
         Catch ex As Exception
 
+        Finally
+            If fs IsNot Nothing Then fs.Close()
+            If gr2 IsNot Nothing Then gr2.Dispose()
         End Try
 
 
