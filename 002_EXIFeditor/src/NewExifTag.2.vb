@@ -43,9 +43,9 @@ Public Class NewExifTag
         If FlatComboBox1.SelectedItem Is Nothing Then Exit Sub
         ' BindSelectedTag must run before CreateSetEditControl, which switches on NewTag.Type
         ' copied from the catalogue.
-        ZobrazTag()
         BindSelectedTag()
         CreateSetEditControl(Me, NewTag, Nothing, editLocation, editSize)
+        ZobrazTag()
 
     End Sub
     Private Sub CreateSetEditControl(ByVal ParentControl As Windows.Forms.Control, _
@@ -57,9 +57,9 @@ Public Class NewExifTag
         Try
             ' Only one editor may sit at editLocation, so any earlier one is taken off the form
             ' first.
-            If Not editControl_dtp Is Nothing Then ParentControl.Controls.Remove(editControl_dtp)
-            If Not editControl_tb Is Nothing Then ParentControl.Controls.Remove(editControl_tb)
-            If Not editControl_btn Is Nothing Then ParentControl.Controls.Remove(editControl_btn)
+            If Not editControl_dtp Is Nothing Then ParentControl.Controls.Remove(editControl_dtp) : editControl_dtp.Dispose()
+            If Not editControl_tb Is Nothing Then ParentControl.Controls.Remove(editControl_tb) : editControl_tb.Dispose()
+            If Not editControl_btn Is Nothing Then ParentControl.Controls.Remove(editControl_btn) : editControl_btn.Dispose()
 
             ' Resets the pending value; from the selection handler this is Nothing, so the date
             ' and byte editors start from MDR.Value.
@@ -80,7 +80,7 @@ Public Class NewExifTag
                         .CustomFormat = "yyyy:MM:dd HH:mm:ss"
                         .Format = DateTimePickerFormat.Custom
                         If IsNothing(MDR.ValueNew) Then
-                            .Value = MDR.Value
+                            If Not IsNothing(MDR.Value) Then .Value = MDR.Value
                         Else
                             .Value = MDR.ValueNew
                         End If
@@ -177,6 +177,8 @@ Public Class NewExifTag
             End With
         Catch ex As Exception
             StatusBar1.Text = ex.Message
+        Finally
+            myBEditor.Dispose()
         End Try
 
     End Sub
@@ -231,7 +233,7 @@ Public Class NewExifTag
             a = MDXML.GetMetadataDatatable.Select(AktualniFiltr)
             For i = 0 To a.Length - 1
                 MDR = CType(a(i), MDXMLclass.metadataRow)
-                If Array.IndexOf(NezobrazujTagy, MDR.TagType) <> 0 Then
+                If NezobrazujTagy Is Nothing OrElse Array.IndexOf(NezobrazujTagy, MDR.TagType) < 0 Then
                     O = New ComboboxItem_ex(MDR.TagClass & "." & MDR.TagName, MDR.TagType)
                     O.Tag = MDR
                     FlatComboBox1.Items.Add(O)
@@ -329,6 +331,7 @@ Public Class NewExifTag
             ' Rebinding here captures the value now in the editor; the same call on selection
             ' change has its ValueNew reset by CreateSetEditControl.
             BindSelectedTag()
+            If Not spravne_zadani Then Exit Sub
             ' Setting DialogResult closes the modal dialog with OK; the caller then reads
             ' AddNewTag.
             DialogResult = Windows.Forms.DialogResult.OK
@@ -411,6 +414,7 @@ Public Class NewExifTag
         Catch ex As Exception
             ' A failed conversion is reported in the status panel and Nothing is returned.
             StatusBarPanel1.Text = ex.Message
+            spravne_zadani = False
         End Try
         Return NewValue
     End Function
