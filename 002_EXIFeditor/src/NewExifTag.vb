@@ -105,7 +105,7 @@ Public Class NewExifTag
             For Each objRow As DataRow In funkce.MDXML.GetMetadataDatatable.Select(AktualniFiltr)
                 m = DirectCast(objRow, metadataRow)
 
-                If Array.IndexOf(NezobrazujTagy, m.TagType) <> 0 Then
+                If Array.IndexOf(NezobrazujTagy, m.TagType) < 0 Then
                     Text_Tagname = String.Format("{0}.{1}", m.TagClass, m.TagName)
 
                     ' The history holds "Class.Name" strings. This lookup works only while the
@@ -141,7 +141,7 @@ Public Class NewExifTag
             StatusBarPanel1.Text = String.Format(MDXML.Get_MessagesByID(58, ""), GroupedComboBox1.Items.Count)
 
         Catch ex As Exception
-
+            StatusBarPanel1.Text = ex.Message
         End Try
 
         ' This runs even after a failed load, because the exception is caught above.
@@ -187,7 +187,7 @@ Public Class NewExifTag
             ' Setting DialogResult closes the modal dialog. The caller then reads AddNewTag.
             Me.DialogResult = Windows.Forms.DialogResult.OK
         Catch ex As Exception
-            StatusBar1.Text = ex.Message
+            StatusBarPanel1.Text = ex.Message
         End Try
 
     End Sub
