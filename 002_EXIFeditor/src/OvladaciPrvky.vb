@@ -15,6 +15,7 @@ Public Class OvladaciPrvky
             ' Smazání starého Edit controlu
             If Not (EditControl Is Nothing) And Not AllowMultiEditControl Then
                 ParentControl.Controls.Remove(EditControl)
+                CType(EditControl, Control).Dispose()
                 EditControl = Nothing
             End If
             ' nastavení / vytvoření typu Edit controlu
