@@ -150,6 +150,7 @@ Public Class RemoveTagsWizard
                 ' Recomputed on every entry to the options page, so it follows files added or
                 ' removed since the last visit.
                 TiffNaVystupu = isThereTIFF(Me.vybrane_soubory)
+                PovolitTIFFcompression()
             Case 5
                 ' The tag table is loaded once, and only for RemoveMetadata. Later visits keep the
                 ' user's tag selections.
@@ -522,8 +523,8 @@ Public Class RemoveTagsWizard
 
             'vymazu settings a nahraju pole
             My.Settings.MyPrefferedTagList.Clear()
-            For index_smazat = 0 To seznam.Count - 1
-                My.Settings.MyPrefferedTagList.Add(String.Format("{0}|{1}", seznam.Keys(index_smazat), seznam.Values(index_smazat)))
+            For Each polozka As DictionaryEntry In seznam
+                My.Settings.MyPrefferedTagList.Add(String.Format("{0}|{1}", polozka.Key, polozka.Value))
             Next
             My.Settings.Save()
             'reload combobox
@@ -827,6 +828,9 @@ Public Class RemoveTagsWizard
                 fs.Close()
             Catch ex As Exception
                 result = ex.Message
+            Finally
+                If fs IsNot Nothing Then fs.Close()
+                If fsout IsNot Nothing Then fsout.Close()
             End Try
         Catch ex As Exception
             result = ex.Message
@@ -989,6 +993,9 @@ Public Class RemoveTagsWizard
             myOrigFile = Nothing
         Catch ex As Exception
             result = ex.Message
+        Finally
+            If src_jpg IsNot Nothing Then src_jpg.Close()
+            If dst IsNot Nothing Then dst.Close()
         End Try
         Return result
     End Function
