@@ -76,7 +76,7 @@ Public Class RenamePatternClass
 
         'File system variables:
         Try
-            fi = New FileInfo(FileName)
+            fi = New FileInfo(Path.Combine(DirectoryName, FileName))
             loc_pattern = loc_pattern.Replace("{filename}", JenJmenoSouboru.ToLower)
             loc_pattern = loc_pattern.Replace("{Filename}", UCase(JenJmenoSouboru.Chars(0)) & JenJmenoSouboru.Substring(1).ToLower)
             loc_pattern = loc_pattern.Replace("{FILENAME}", JenJmenoSouboru.ToUpper)
@@ -95,6 +95,7 @@ Public Class RenamePatternClass
                 lngStartBracketPosition = loc_pattern.IndexOf("{", lngCurrentPoint)
                 If lngStartBracketPosition <> -1 Then
                     lngEndBracketPosition = loc_pattern.IndexOf("}", lngStartBracketPosition)
+                    If lngEndBracketPosition = -1 Then Exit Do
                     strExtractedVariable = loc_pattern.Substring(lngStartBracketPosition, 1 + lngEndBracketPosition - lngStartBracketPosition)
                     lstExtractedVars.Add(strExtractedVariable)
                     lngCurrentPoint = lngEndBracketPosition
