@@ -140,12 +140,14 @@ Public Class SavePicture
             For Each Soubor__1 As String In mSeznamSouboru
 
 
+                Dim filestreami As FileStream = Nothing
+                Dim filegeststream As FileStream = Nothing
                 Try
                     StatusStrip1.Text = Soubor__1 & "..."
                     ' Lets the form repaint between files, since the loop runs on the UI thread.
                     My.Application.DoEvents()
 
-                    Dim filestreami As FileStream = New FileStream(Soubor__1, FileMode.Open, FileAccess.Read)
+                    filestreami = New FileStream(Soubor__1, FileMode.Open, FileAccess.Read)
 
                     Select Case Path.GetExtension(Soubor__1).ToLower
                         Case ".jpg", ".jpeg"
@@ -200,7 +202,7 @@ Public Class SavePicture
 
                     litera = GetNewFilename(Soubor__1)
                     ' FileMode.Create overwrites any existing file with the same name.
-                    Dim filegeststream As New FileStream(litera, FileMode.Create, FileAccess.ReadWrite)
+                    filegeststream = New FileStream(litera, FileMode.Create, FileAccess.ReadWrite)
                     encoder.Save(filegeststream)
                     filegeststream.Close()
                     ' Progress advances only for files that save without an error.
@@ -215,6 +217,9 @@ Public Class SavePicture
 
                 Catch ex As Exception
                     AddResultNode(Soubor__1, ex.Message)
+                Finally
+                    If filegeststream IsNot Nothing Then filegeststream.Close()
+                    If filestreami IsNot Nothing Then filestreami.Close()
                 End Try
 
                 tree.ExpandAll()
@@ -294,7 +299,7 @@ Public Class SavePicture
                 End Select
             End If
         Catch ex As Exception
-
+            Throw
         End Try
 
 
