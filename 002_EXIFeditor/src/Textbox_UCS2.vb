@@ -44,7 +44,8 @@ Public Class Textbox_UCS2
         If zacatek = Text.Length Then
             Return
         End If
-        konec = Text.IndexOf(";", zacatek + 1)
+        konec = Text.IndexOf(";", zacatek)
+        If konec < 0 Then konec = Text.Length
         delka = konec - zacatek
         Me.SelectionStart = zacatek
         Me.SelectionLength = delka
