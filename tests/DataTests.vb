@@ -58,6 +58,12 @@ Public Class DataTests
             Next
             Assert.Empty(without)
         End Using
+        ' a numerator beyond a rational's range leaves the value as it was
+        Using r As New edit_rational
+            r.TextBox2.Text = "1"
+            r.TextBox1.Text = "3000000000"
+            Assert.Equal(0UL, r.Value)
+        End Using
     End Sub
 
     ''' <summary>Metadata.GetStringValue shows indexy(CInt(value)).Label: the position is the value.</summary>

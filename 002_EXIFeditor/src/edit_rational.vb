@@ -41,10 +41,14 @@ Public Class edit_rational
     End Sub
 
     Private Sub calculate()
-        ' Invalid text or a denominator of "0" leaves CurrentValue at its last valid value and
-        ' raises nothing.
+        ' Invalid or out-of-range text or a denominator of "0" leaves CurrentValue at its last
+        ' valid value and raises nothing.
         If IsNumeric(TextBox1.Text) And IsNumeric(TextBox2.Text) And TextBox2.Text <> "0" Then
-            CurrentValue = EXIFeditor.Metadata.GetRationalFromString(CType(TextBox1.Text, Integer) & "/" & CType(TextBox2.Text, Integer))
+            Try
+                CurrentValue = EXIFeditor.Metadata.GetRationalFromString(CType(TextBox1.Text, Integer) & "/" & CType(TextBox2.Text, Integer))
+            Catch ex As OverflowException
+                Return
+            End Try
             RaiseEvent ValueChanged(Me)
         End If
     End Sub
