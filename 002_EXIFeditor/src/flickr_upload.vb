@@ -258,7 +258,7 @@ Public Class flickr_upload
             ' The bar is reset on completion so the next photo starts from empty.
             pb.Value = 0
         Else
-            pb.Value = e.Bytes
+            pb.Value = Math.Min(e.Bytes, pb.Maximum)
         End If
         ' The upload runs synchronously on the UI thread. DoEvents lets the progress bar repaint
         ' and the form handle input in the meantime.
