@@ -88,6 +88,7 @@ Public Module funkce
         Dim filetitle As String = ""
         Try
             Retval = Path.GetTempFileName
+            File.Delete(Retval)
             Directory = Path.GetDirectoryName(Retval)
             filetitle = Path.GetFileName(Retval)
             filetitle = My.Application.Info.ProductName & "_" & filetitle
@@ -292,9 +293,13 @@ Public Module funkce
             Retval = String.Format(MDXML.Get_MessagesByID(61, ""), ImagePixelFormat, ImageWidth, ImageHeight, FileSize, FileSaved)
             FS.Close()
             FS = Nothing
+            BMP.Dispose()
             BMP = Nothing
         Catch ex As Exception
 
+        Finally
+            If FS IsNot Nothing Then FS.Close()
+            If BMP IsNot Nothing Then BMP.Dispose()
         End Try
         Return Retval
     End Function
@@ -415,7 +420,7 @@ Public Module funkce
         Dim ArrImageBytes() As Byte = Nothing
         Dim MS As System.IO.MemoryStream = Nothing
         Try
-            FS = New IO.FileStream(Filename, System.IO.FileMode.Open)
+            FS = New IO.FileStream(Filename, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             FileSizeB = FS.Length
             ReDim ArrImageBytes(FileSizeB)
             FS.Read(ArrImageBytes, 0, FileSizeB)
@@ -475,9 +480,9 @@ Public Module funkce
 
                 Catch ex As SerializationException
                     MsgBox(ex.Message)
+                Finally
+                    F.Close()
                 End Try
-
-                F.Close()
             End If
         Catch ex As Exception
             basicWindow.StatusBar.Text = ex.Message
@@ -490,7 +495,7 @@ Public Module funkce
         Dim Nazev As String = ""
         Dim Filename As String = ""
         Dim SF As SoapFormatter = New SoapFormatter
-        Dim s As Stream
+        Dim s As Stream = Nothing
         Dim sfd As New SaveFileDialog
         sfd.Filter = MDXML.Get_MessagesByID(38, "")
         Try
@@ -502,6 +507,8 @@ Public Module funkce
             Nazev = Filename
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            If s IsNot Nothing Then s.Close()
         End Try
         Return Nazev
 
@@ -585,6 +592,7 @@ Public Module funkce
                 Retval = MDXML.Get_Timezones_GetDataByID(My.Settings.geotagger_gpx_timezoneID)(0).Time_zone
             Else
                 'Spočítání globálního TZoffsetu (default)
+                If GetOffsetForDate = Nothing Then GetOffsetForDate = Now
                 tz = TimeZone.CurrentTimeZone.GetUtcOffset(GetOffsetForDate)
                 If TimeZone.CurrentTimeZone.IsDaylightSavingTime(GetOffsetForDate) Then DST = ",DST"
                 If tz.TotalHours < 0 Then
@@ -682,7 +690,7 @@ Public Module funkce
         Catch ex As Exception
 
         End Try
-        Return True
+        Return False
     End Function
 
 #End Region 'getversion
