@@ -57,8 +57,8 @@ Partial Public Class geotagger
                 Try
                     ' A zero in either coordinate counts as no position, the same rule
                     ' MarkerExists follows below.
-                    If lat <> 0 And lng <> 0 Then
-                        alt = Geonames.GeoNamesOrgWebservice.GetElevation(lat, lng, Geonames.ElevationModel.SRTM3)
+                    If GetValFromHTML("lat") <> 0 And GetValFromHTML("long") <> 0 Then
+                        alt = Geonames.GeoNamesOrgWebservice.GetElevation(GetValFromHTML("lat"), GetValFromHTML("long"), Geonames.ElevationModel.SRTM3)
                     End If
                 Catch ex As Exception
                 End Try
@@ -147,6 +147,14 @@ Partial Public Class geotagger
                     ' gives 14, floor(25.278) = 25 minutes and round(3600 × 0.004633) = 17
                     ' seconds, shown as 14° 25' 17" E.
                     Dim sekundy As Double = Math.Round(3600 * (CDbl(coord) - (st + minuty / 60)))
+                    If sekundy >= 60 Then
+                        sekundy -= 60
+                        minuty += 1
+                        If minuty >= 60 Then
+                            minuty -= 60
+                            st += 1
+                        End If
+                    End If
                     retval = String.Format("{0}{4} {1}' {2}"" {3}", st, minuty, sekundy, udrz_sirky, ChrW(176))
                 Case enumCoordsMode.Dec
                     retval = Math.Round(coord, 4) & ChrW(176)
@@ -224,10 +232,11 @@ Partial Public Class geotagger
             ' that fails to parse stops the loading of all later ones, because the Try covers the
             ' whole loop.
             For Each rad As String In My.Settings.geotagger_favorites
-                txt = rad.Split(";")(0)
+                Dim parts() As String = rad.Split(";"c)
+                txt = String.Join(";", parts, 0, parts.Length - 2)
                 TP = New funkce.Coordinate
-                TP.Latitude = CDec(rad.Split(";")(1))
-                TP.Longitude = CDec(rad.Split(";")(2))
+                TP.Latitude = CDec(parts(parts.Length - 2))
+                TP.Longitude = CDec(parts(parts.Length - 1))
                 mnu = New ToolStripMenuItem(txt, My.Resources.Resources.kmines, AddressOf NavigateTo)
                 mnu.Name = My.Settings.geotagger_favorites_prefix & i
                 mnu.Tag = TP
@@ -390,6 +399,7 @@ Partial Public Class geotagger
             WebBrowser1.Navigate(url)
         Catch ex As Exception
         End Try
+        If sava_culture IsNot Nothing Then Threading.Thread.CurrentThread.CurrentCulture = sava_culture
     End Sub
 
     Private Function GetTrackInJS(ByVal SelectedTrack As EXIFeditor.GPXUtilClass.GPXTrack, ByVal FullDetail As Boolean) As String
