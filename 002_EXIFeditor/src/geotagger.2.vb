@@ -336,6 +336,7 @@ Partial Public Class geotagger
                 Try
 
                     NearestPlace = GeoNamesOrgWebservice.FindNearby(Foto.Latitude, Foto.Longitude, GeoNamesDataStyle.Full)
+                    Foto.GeonamesData.ID = NearestPlace.Id
                     Foto.GeonamesData.Country = NearestPlace.CountryName
                     Foto.GeonamesData.Region = NearestPlace.AdminName1
                     Foto.GeonamesData.Nearest = NearestPlace.Name
@@ -443,10 +444,10 @@ Partial Public Class geotagger
                 .Columns("longitude").DisplayIndex = 5
                 .Columns("altitude").DisplayIndex = 6
                 .Columns("log").DisplayIndex = 7
-                .Columns("geonames_country").Visible = True
-                .Columns("geonames_AdminName1").Visible = True
-                .Columns("geonames_nearest_city").Visible = True
-                .Columns("geonames_distance").Visible = True
+                .Columns("geonames_country").Visible = My.Settings.geotagger_geonames_on
+                .Columns("geonames_AdminName1").Visible = My.Settings.geotagger_geonames_on
+                .Columns("geonames_nearest_city").Visible = My.Settings.geotagger_geonames_on
+                .Columns("geonames_distance").Visible = My.Settings.geotagger_geonames_on
 
                 'Vlastnosti sloupcu
                 .Columns("status_img").Width = 40
