@@ -137,6 +137,7 @@ Partial Public Class geotagger
         End If
         ' This runs even if the options dialog was cancelled.
         ZobrazPredvolby()
+        f.Dispose()
     End Sub
 
     Private Sub save_btn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles save_btn.Click
@@ -170,6 +171,7 @@ Partial Public Class geotagger
         m = New Hashtable  'list of metadata originally in photo
 
         'check only if options GPS or Other Metadata are enabled
+        Try
         With f
             If .ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
 
@@ -228,7 +230,7 @@ Partial Public Class geotagger
                             p.Add(ExifInfo)
 
 
-                            v = Metadata.GetRationalFromDouble(Convert.ToDouble(PhotoInfoData.Altitude))
+                            v = Metadata.GetRationalFromDouble(Math.Abs(Convert.ToDouble(PhotoInfoData.Altitude)))
                             ExifInfo = New PopisZmen("6", "EXIF.GPSInfo.GPSAltitude", T_Rational, Nothing, v, Nothing)
                             p.Add(ExifInfo)
                         End If
@@ -282,6 +284,9 @@ Partial Public Class geotagger
 
             Next
         End With
+        Finally
+            f.Dispose()
+        End Try
 
         progress.Value = 0
 
@@ -452,10 +457,10 @@ Partial Public Class geotagger
             SelectedPointCoord.Latitude = PointCoord.Latitude
             SelectedPointCoord.Longitude = PointCoord.Longitude
 
-            ' Both coordinates must be nonzero. Latitude 0 with longitude 0 is treated as "no
+            ' At least one coordinate must be nonzero. Latitude 0 with longitude 0 is treated as "no
             ' position", as in ToolStripMenuItem7.
-            ShowOnMapToolStripMenuItem.Enabled = SelectedPointCoord.Latitude <> 0 And SelectedPointCoord.Longitude <> 0
-            ShowOnMapBtn.Enabled = SelectedPointCoord.Latitude <> 0 And SelectedPointCoord.Longitude <> 0
+            ShowOnMapToolStripMenuItem.Enabled = SelectedPointCoord.Latitude <> 0 Or SelectedPointCoord.Longitude <> 0
+            ShowOnMapBtn.Enabled = SelectedPointCoord.Latitude <> 0 Or SelectedPointCoord.Longitude <> 0
         Catch ex As Exception
 
         End Try
