@@ -129,7 +129,7 @@ Partial Public Class geotagger
             Else
                 'jinak je chosenNode.Tag = SelectedTrack
                 TrackSelected = True ' ... jinak se kliklo primo na jeden Track z GPX
-                Me.SelectedTrack = chosenNode.Tag
+                If chosenNode.Tag IsNot Nothing Then Me.SelectedTrack = chosenNode.Tag
                 ' The first track point becomes the map center. A track with no points throws here
                 ' and is handled below.
                 pt = CType(Me.SelectedTrack.TrackPoints(0), GPXUtilClass.GPXTrkPoint)
