@@ -172,6 +172,7 @@ Partial Public Class geotagger
         Dim zmeny() As PopisZmen = Nothing
         Dim LongZmeny As New ArrayList
         Dim LogComplete As String = ""
+        Dim SaveFailed As Boolean = False
         Dim logbook As Metadata.Log
         Dim ExifLog As New ArrayList
         Dim x As String = ""
@@ -186,7 +187,7 @@ Partial Public Class geotagger
         Dim lbl As Label = Nothing
 
         'Ziska udaje o tom, jake atributy budou aktualizovany
-        If frm.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
+        If frm.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then frm.Dispose() : Exit Sub
 
         'aktualizuje data v progressbaru
         With Me.progress
@@ -299,6 +300,7 @@ Partial Public Class geotagger
 
                     Else
                         'Zmeny se NEpodarilo ulozit
+                        SaveFailed = True
                         dr.status_img = GetPictureStatus(geotagger.StatusIcon.ErrorOnSave)
                         dr.log = LogComplete
 
@@ -319,6 +321,7 @@ Partial Public Class geotagger
                 Me.status.Image = My.Resources._16_message_warn
                 Me.status.Text = ex.Message
                 progress.Value = 0
+                frm.Dispose()
                 Exit Sub
 
             End Try
@@ -327,9 +330,10 @@ Partial Public Class geotagger
 
         'vymaze obsah progressbaru
         progress.Value = 0
+        frm.Dispose()
 
         'informuje o behu funkce
-        If LogComplete = "" Then
+        If Not SaveFailed Then
             Me.status.Image = My.Resources.Information16
             Me.status.Text = MDXML.Get_MessagesByID(4, "")
         Else
@@ -536,10 +540,9 @@ Partial Public Class geotagger
             co.Latitude = pi.Latitude
             co.Longitude = pi.Longitude
 
-            ' Both coordinates must be nonzero, so a photo on the equator or the prime meridian
-            ' cannot be shown on the map.
-            Me.ShowOnMapToolStripMenuItem.Enabled = (co.Latitude <> 0) And (co.Longitude <> 0)
-            Me.ShowOnMapBtn.Enabled = (co.Latitude <> 0) And (co.Longitude <> 0)
+            ' The photo can be shown on the map unless both coordinates are exactly 0.
+            Me.ShowOnMapToolStripMenuItem.Enabled = (co.Latitude <> 0) Or (co.Longitude <> 0)
+            Me.ShowOnMapBtn.Enabled = (co.Latitude <> 0) Or (co.Longitude <> 0)
 
         Catch ex As Exception
 
