@@ -122,7 +122,7 @@ Partial Public Class geotagger
 
             Else
                 TrackSelected = True
-                SelectedTrack = node.Tag
+                If node.Tag IsNot Nothing Then SelectedTrack = node.Tag
                 CoordData = SelectedTrack.TrackPoints.Item(0)
 
                 Value.Altitude = CoordData.Altitude
@@ -227,6 +227,7 @@ Partial Public Class geotagger
         'smaze zaznam v seznamu
         Dim R As TreeNode
         R = gpstree.SelectedNode()
+        If R Is Nothing Then Exit Sub
         ' Climbs to the level-0 file node, so removing from a track or child node removes the
         ' whole file's subtree.
         While Not R.Level = 0
@@ -417,7 +418,8 @@ Partial Public Class geotagger
 
             DisplayTracksInTree()
         Catch ex As Exception
-
+            status.Text = ex.Message
+            status.Image = My.Resources._16_message_warn
         End Try
     End Sub
 
