@@ -256,6 +256,7 @@ Partial Public Class geotagger
             If My.Settings.geotagger_geonames_on And dzb.Latitude <> 0 And dzb.Longitude <> 0 Then
                 Try
                     g = GeoNamesOrgWebservice.FindNearby(dzb.Latitude, dzb.Longitude, GeoNamesDataStyle.Full)
+                    dzb.GeonamesData.ID = g.Id
 
                     dzb.GeonamesData.Country = g.CountryName
                     dzb.GeonamesData.Region = g.AdminName1
@@ -345,10 +346,10 @@ Partial Public Class geotagger
                 .Columns.Item("longitude").DisplayIndex = 5
                 .Columns.Item("altitude").DisplayIndex = 6
                 .Columns.Item("log").DisplayIndex = 7
-                .Columns.Item("geonames_country").Visible = True
-                .Columns.Item("geonames_AdminName1").Visible = True
-                .Columns.Item("geonames_nearest_city").Visible = True
-                .Columns.Item("geonames_distance").Visible = True
+                .Columns.Item("geonames_country").Visible = My.Settings.geotagger_geonames_on
+                .Columns.Item("geonames_AdminName1").Visible = My.Settings.geotagger_geonames_on
+                .Columns.Item("geonames_nearest_city").Visible = My.Settings.geotagger_geonames_on
+                .Columns.Item("geonames_distance").Visible = My.Settings.geotagger_geonames_on
 
                 .Columns.Item("status_img").Width = 40
                 .Columns.Item("status_img").HeaderText = ""
