@@ -9,6 +9,8 @@ Public Class LocalServer
     Private closed As Boolean
     Public ReadOnly Property Url As String
     Public Property Body As Byte()
+    ''' <summary>Sends the body chunked, with no Content-Length.</summary>
+    Public Property Chunked As Boolean
     Public ReadOnly Property Requests As New List(Of String)
 
     Public Sub New(Optional body As Byte() = Nothing)
@@ -29,6 +31,9 @@ Public Class LocalServer
                 Requests.Add(ctx.Request.RawUrl)
                 If Body Is Nothing Then
                     ctx.Response.StatusCode = 404
+                ElseIf Chunked Then
+                    ctx.Response.SendChunked = True
+                    ctx.Response.OutputStream.Write(Body, 0, Body.Length)
                 Else
                     ctx.Response.ContentLength64 = Body.Length
                     ctx.Response.OutputStream.Write(Body, 0, Body.Length)

@@ -25,8 +25,8 @@ Public Class UpdaterTests
         End Using
     End Function
 
-    <Fact>
-    Public Sub UpdateCopiesNewerFileAndKeepsOlder()
+    <Theory, InlineData(False), InlineData(True)>
+    Public Sub UpdateCopiesNewerFileAndKeepsOlder(chunked As Boolean)
         Dim app = Path.Combine(Path.GetTempPath, Path.GetRandomFileName)
         Directory.CreateDirectory(Path.Combine(app, "doc"))
         File.WriteAllText(Path.Combine(app, "MetaEditor.exe"), "old exe")
@@ -35,7 +35,7 @@ Public Class UpdaterTests
         File.SetLastWriteTime(Path.Combine(app, "MetaEditor.exe"), now.AddDays(-10))
         File.SetLastWriteTime(Path.Combine(app, "doc", "readme.txt"), now.AddDays(-1))
 
-        Using server As New LocalServer(MakeZip(now.AddDays(-2), now.AddDays(-5)))
+        Using server As New LocalServer(MakeZip(now.AddDays(-2), now.AddDays(-5))) With {.Chunked = chunked}
             SetSource(server.Url)
             Using frm As New MEupdater.Form1
                 frm.Show()

@@ -90,15 +90,15 @@ Public Class Form1
     Private Function DownloadFile() As String
         Dim wfile As String = System.IO.Path.GetTempFileName() ' temporary file
         Dim contentLength As Long = 0
-        Dim response As System.Net.HttpWebResponse
+        Dim response As System.Net.HttpWebResponse = Nothing
         Dim buffer_size As Integer = 100000000
         Dim source As Uri = Nothing
-        Dim stream As System.IO.Stream
+        Dim stream As System.IO.Stream = Nothing
         Dim n_zbyva As Integer
         Dim n_loaded As Integer
         Dim b As Integer
         Dim buffer As Byte()
-        Dim myFile As System.IO.FileStream
+        Dim myFile As System.IO.FileStream = Nothing
 
         Dim url As String = ""
 
@@ -113,7 +113,7 @@ Public Class Form1
             contentLength = response.ContentLength
             With ProgressBar1
                 .Minimum = 0
-                .Maximum = CInt(contentLength)
+                .Maximum = CInt(If(contentLength > 0, contentLength, buffer_size + 1))
                 .Value = 0
                 .Step = 1
                 .Visible = True
@@ -134,7 +134,7 @@ Public Class Form1
                     Exit While
                 End If
                 n_loaded += b
-                Label5.Text = String.Format("Received {0} kB of {1} kB ({2}%)", Math.Round(n_loaded / 1024, 0), Math.Round(contentLength / 1024, 0), Math.Round(((n_loaded * 100) / contentLength), 0))
+                Label5.Text = String.Format("Received {0} kB of {1} kB ({2}%)", Math.Round(n_loaded / 1024, 0), Math.Round(contentLength / 1024, 0), Math.Round(((CLng(n_loaded) * 100) / contentLength), 0))
                 My.Application.DoEvents()
                 ' how many bytes has not yes been reading
                 n_zbyva = n_zbyva - b
@@ -151,6 +151,9 @@ Public Class Form1
             response.Close()
 
         Catch ex As Exception
+            If myFile IsNot Nothing Then myFile.Close()
+            If stream IsNot Nothing Then stream.Close()
+            If response IsNot Nothing Then response.Close()
             System.IO.File.Delete(wfile)
             wfile = ""
         End Try
@@ -188,6 +191,7 @@ Public Class Form1
         Dim soubor As String ' original file in ExtractedTmpPath
         Dim nsoubor As String = ""  ' file in TargetPath
         Dim newFilesText As String = ""
+        Dim updateFailed As Boolean = False
 
         Try
             ' this nuber will be printed to progres bar
@@ -231,7 +235,8 @@ Public Class Form1
             CheckBox1.Checked = True
 
         Catch ex As Exception
-
+            updateFailed = True
+            chyby &= ex.Message & vbNewLine
         End Try
 
         ' delete old archive
@@ -242,7 +247,7 @@ Public Class Form1
         End Try
 
 
-        Label9.Text = "Update done."
+        Label9.Text = If(updateFailed, "Update failed.", "Update done.")
         Label8.Text = ""
         If chyby <> "" Then LinkLabel1.Visible = True
 
