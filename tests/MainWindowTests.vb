@@ -322,6 +322,7 @@ Public Class MainWindowTests
         Assert.True(funkce.OnlineVerzeJeNovejsi(String.Format("{0}.{1}.{2}", v.Major, v.Minor + 10, 0)))
         Assert.False(funkce.OnlineVerzeJeNovejsi(v.ToString))
         Assert.False(funkce.OnlineVerzeJeNovejsi(String.Format("{0}.99.99.99", v.Major - 1)))
+        Assert.False(funkce.OnlineVerzeJeNovejsi("<html>Service unavailable</html>"))
     End Sub
 
     <Fact>

@@ -42,6 +42,7 @@ Public Module funkce
         Dim ret As String = ""
         Try
             ret = IO.Path.GetTempFileName
+            IO.File.Delete(ret)
 
             newTempFolder = IO.Path.GetDirectoryName(ret)
             newTempFile = IO.Path.GetFileName(ret)
@@ -295,9 +296,13 @@ Public Module funkce
 
             NacteniFotky.Close()
             NacteniFotky = Nothing
+            FotkaBmp.Dispose()
             FotkaBmp = Nothing 'nutne vuci chybe "Out of memory"
         Catch ex As Exception
 
+        Finally
+            If NacteniFotky IsNot Nothing Then NacteniFotky.Close()
+            If FotkaBmp IsNot Nothing Then FotkaBmp.Dispose()
         End Try
 
 
@@ -490,7 +495,7 @@ Public Module funkce
         Dim mbr As IO.MemoryStream = Nothing
 
         Try
-            BitmapFile = New IO.FileStream(Filename, IO.FileMode.Open)
+            BitmapFile = New IO.FileStream(Filename, IO.FileMode.Open, IO.FileAccess.Read)
             FileLength = BitmapFile.Length
 
             ReDim FileData(FileLength) 'musi se nastavit vzhledem k velikosti, jinak se posledni bajty neprectou
@@ -590,8 +595,9 @@ Public Module funkce
                 Catch exSerialization As SerializationException
 
                     MsgBox(exSerialization.Message)
+                Finally
+                    s.Close()
                 End Try
-                s.Close()
             End If
 
 
@@ -604,7 +610,7 @@ Public Module funkce
 
     Public Function SaveChangesToFile(ByVal SeznamZmen As ArrayList) As String
         Dim ret As String = ""
-        Dim s As IO.Stream
+        Dim s As IO.Stream = Nothing
         Dim sFormatter As IFormatter = New SoapFormatter
         Dim FileName As String = ""
 
@@ -623,6 +629,8 @@ Public Module funkce
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            If s IsNot Nothing Then s.Close()
         End Try
 
         Return ret
@@ -738,6 +746,7 @@ Public Module funkce
             Else
                 'pokud si uzivatel na strance 'Timezone' nevybral nejakou timezone, ale nastavil
                 'volbu, ze se data berou z windows timezone (default value), pak si my vezmeme odtud data
+                If GetOffsetForDate = Nothing Then GetOffsetForDate = Now
                 GetOffsetByTimespan = TimeZone.CurrentTimeZone.GetUtcOffset(GetOffsetForDate)
                 If TimeZone.CurrentTimeZone.IsDaylightSavingTime(GetOffsetForDate) Then suffixDST = ",DST"
                 If GetOffsetByTimespan.TotalHours < 0 Then
@@ -853,7 +862,7 @@ Public Module funkce
     End Function
 
     Public Function OnlineVerzeJeNovejsi(ByVal OnlineVerze As String) As Boolean
-        Dim JeNovejsi As Boolean = True
+        Dim JeNovejsi As Boolean = False
         Dim pom As String
         Dim vPole(3) As Integer
         Dim i As Integer = 0
