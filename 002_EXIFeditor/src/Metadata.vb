@@ -1026,7 +1026,7 @@ Public Class Metadata
             mdr = CType(MD.Item("GPSInfo.GPSLongitude"), MD_row)
             poloha.GPSLongitude = GetGPSDouble(mdr.Value)
             mdr = CType(MD.Item("GPSInfo.GPSAltitude"), MD_row)
-            poloha.GPSAltitude = GetGPSDouble(mdr.Value)
+            poloha.GPSAltitude = GetRationalDouble(mdr.Value)
             mdr = CType(MD.Item("GPSInfo.GPSAltitudeRef"), MD_row)
             poloha.GPSAltitudeRef = CStr(mdr.Value)
 
