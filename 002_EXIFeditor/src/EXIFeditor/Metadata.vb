@@ -1295,8 +1295,8 @@ Public Class Metadata
 
             For Each bf In bd.Frames
                 ' Decoded frame metadata is read-only, so changes go to a clone.
-                bmMetadata = CType(bf.Metadata.Clone, BitmapMetadata)
                 If Not bf Is Nothing And Not bf.Metadata Is Nothing Then
+                    bmMetadata = CType(bf.Metadata.Clone, BitmapMetadata)
 
                     ' Only JPEG frames get padding queries.
                     If GetFileType = TypSouboruEnum.JPEG Then
