@@ -436,6 +436,7 @@ Partial Public Class geotagger
             Me.WebBrowser1.Navigate(UrlAdress)
         Catch ex As Exception
         End Try
+        If org_thread IsNot Nothing Then Threading.Thread.CurrentThread.CurrentCulture = org_thread
     End Sub
 
     Private Function GetTrackInJS(ByVal SelectedTrack As GPXUtilClass.GPXTrack, ByVal FullDetail As Boolean) As String
