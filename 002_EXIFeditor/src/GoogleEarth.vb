@@ -56,6 +56,7 @@ Public Class GoogleEarth
         Dim KML_pozicovnik As String = ""
         Dim KMZ_pozicovnik As ICSharpCode.SharpZipLib.Zip.ZipEntry = Nothing
         Dim KML_soubor As FileStream = Nothing
+        Dim noveKmz As ICSharpCode.SharpZipLib.Zip.ZipOutputStream = Nothing
 
         Try
             'ziskani jmena souboru:
@@ -65,7 +66,7 @@ Public Class GoogleEarth
             KML_pozicovnik = GetKMLFile(GPS, Comment, MD)
 
             'Vytvoreni souboru .KMZ z KML souboru
-            Dim noveKmz As New ICSharpCode.SharpZipLib.Zip.ZipOutputStream(File.Create(ret))
+            noveKmz = New ICSharpCode.SharpZipLib.Zip.ZipOutputStream(File.Create(ret))
             noveKmz.SetLevel(9)
             KML_soubor = File.OpenRead(KML_pozicovnik)
             Dim buffer(KML_soubor.Length - 1) As Byte
@@ -80,7 +81,10 @@ Public Class GoogleEarth
             noveKmz.Close()
 
         Catch ex As Exception
-
+            ret = ""
+        Finally
+            If KML_soubor IsNot Nothing Then KML_soubor.Close()
+            If noveKmz IsNot Nothing Then noveKmz.Close()
         End Try
 
         Return ret
@@ -128,6 +132,8 @@ Public Class GoogleEarth
 
         Catch ex As Exception
 
+        Finally
+            If ziphelp IsNot Nothing Then ziphelp.Close()
         End Try
 
         Return ret
