@@ -185,7 +185,7 @@ Public Class GoogleEarth
             If CDbl(arr(1)) < 0 Then NewGPS.GPSLatitudeRef = "S" Else NewGPS.GPSLatitudeRef = "N"
 
             If arr.Length = 3 Then
-                NewGPS.GPSAltitude = CDbl(arr(2))
+                NewGPS.GPSAltitude = Math.Abs(CDbl(arr(2)))
                 If CDbl(arr(2)) < 0 Then NewGPS.GPSAltitudeRef = 1 Else NewGPS.GPSAltitudeRef = 0
             End If
 
