@@ -148,6 +148,7 @@ Partial Public Class geotagger
 
         ' Runs whether or not the dialog changed anything.
         ZobrazPredvolby()
+        frm.Dispose()
 
     End Sub
 
@@ -253,7 +254,7 @@ Partial Public Class geotagger
                         zmeny = New PopisZmen() {New PopisZmen("5", TAGCLASS & "GPSAltitudeRef", T_Byte, Nothing, CType(value, Byte), Nothing)}
                         LongZmeny.Add(zmeny(0))
 
-                        value = GetRationalFromDouble(CType(PL.Altitude, Double))
+                        value = GetRationalFromDouble(Math.Abs(CType(PL.Altitude, Double)))
                         zmeny = New PopisZmen() {New PopisZmen("6", TAGCLASS & "GPSAltitude", T_Rational, Nothing, value, Nothing)}
 
                         LongZmeny.Add(zmeny(0))
