@@ -580,7 +580,7 @@ Module Module1
             PopisZmen = New PopisZmen("5", "EXIF.GPSInfo.GPSAltitudeRef", Metadata.T_Byte, Nothing, objekt, Nothing)
             RetVal.Add(PopisZmen)
             'call
-            objekt = Metadata.GetRationalFromDouble(Convert.ToDouble(Coords.Altitude))
+            objekt = Metadata.GetRationalFromDouble(Math.Abs(Convert.ToDouble(Coords.Altitude)))
             PopisZmen = New PopisZmen("6", "EXIF.GPSInfo.GPSAltitude", Metadata.T_Rational, Nothing, objekt, Nothing)
             RetVal.Add(PopisZmen)
             'end call
