@@ -156,6 +156,7 @@ Partial Public Class geotagger
         Dim log As Metadata.Log
         Dim lObjects As New ArrayList
         Dim st As String
+        Dim SaveFailed As Boolean = False
         Dim PhotoInfoData As PhotoInfo
         Dim GPSRef As String, GPSData As String
         Dim MDR As MDXMLclass.metadataRow
@@ -263,6 +264,7 @@ Partial Public Class geotagger
                             PhotoInfoData.IsChanged = False
                             n.photoinfo = PhotoInfoData
                         Else
+                            SaveFailed = True
                             n.status_img = GetPictureStatus(StatusIcon.ErrorOnSave)
                             n.log = st
                         End If
@@ -290,10 +292,9 @@ Partial Public Class geotagger
 
         progress.Value = 0
 
-        ' st holds only the log of the last photo written, so earlier failures show up only in
-        ' their own rows. If no photo was changed, st is still Nothing, which VB treats as equal
-        ' to "", and the success message is shown.
-        If st = "" Then
+        ' SaveFailed is set by a failure in any photo, not only the last one. If no photo was
+        ' changed, it stays False and the success message is shown.
+        If Not SaveFailed Then
             status.Image = CType(My.Resources.Information16, System.Drawing.Image)
             status.Text = MDXML.Get_MessagesByID(4)
         Else
