@@ -224,6 +224,7 @@ Partial Public Class geotagger
         ' afterwards.
         gpxclass.RemoveGPX(GPXfilenameSelected)
         remove_now = gpstree.SelectedNode
+        If remove_now Is Nothing Then Exit Sub
         ' A track or point node climbs to its level-0 file node, so the whole file subtree is
         ' removed.
         While remove_now.Level <> 0
@@ -402,6 +403,8 @@ Partial Public Class geotagger
             TrackSelected = False
             DisplayTracksInTree()
         Catch ex As Exception
+            status.Text = ex.Message
+            status.Image = My.Resources._16_message_warn
         End Try
     End Sub
 
