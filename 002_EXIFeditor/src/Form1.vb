@@ -77,13 +77,13 @@ Partial Public Class Form1
             filename_short = FileName
         End If
 
-        ' Reduced to the bare file name because the list shows names, not paths.
-        filename_short = System.IO.Path.GetFileName(filename_short)
 
-
-        ' FindString matches the start of item text. If two folders hold files with the same name,
-        ' the first listed item is selected. -1 (no match) clears the selection.
-        ind = filelist.FindString(filename_short)
+        ' The item whose full path in Hodnota equals the opened file is selected. -1 (no match)
+        ' clears the selection.
+        ind = -1
+        For i As Integer = 0 To filelist.Items.Count - 1
+            If CType(filelist.Items(i), ComboboxItem_ex).Hodnota = filename_short Then ind = i
+        Next
         filelist.SelectedIndex = ind
         ' These commands stay enabled only while the list holds at least one file.
         ToolStripButton9.Enabled = Not filelist.Items.Count.Equals(0)
@@ -203,9 +203,9 @@ Partial Public Class Form1
             ' control. That value is converted per each tag's own class.
             If My.Settings.AF_date_apply_to_all And MDR.Type = T_Date Then
                 For Each TGR As MDXMLclass.metadataRow In Metadata.GetDatumoveTagy(MDXML.GetMetadataDatatable)
-                    change_ID = TagVSeznamuZmen(TGR.TagName)
                     For Each x As MD_row In Me.MData.Values
                         If x.Name = TGR.TagName Then
+                            change_ID = TagVSeznamuZmen(x.Tag)
                             pz = New PopisZmen(x.Tag, x.TagClass & "." & x.Name, x.Type, x.Value, GetNewValue(x.TagClass), MDR.AdvancedFeatures)
                             If change_ID = -1 Then SeznamZmen.Add(pz) Else SeznamZmen(change_ID) = pz
                         End If
