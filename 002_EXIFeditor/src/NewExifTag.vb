@@ -172,6 +172,7 @@ Public Class NewExifTag
 
             NewTag = BindSelectedTag(seznam_item)
             NewTag.ValueNew = GetNewValue(metadataRow.TagClass)
+            If Not spravne_zadani Then Exit Sub
 
             My.Settings.NewTagHistory.Add(seznam_item.Text)
 
@@ -266,6 +267,7 @@ Public Class NewExifTag
 
         Catch ex As Exception
             StatusBarPanel1.Text = ex.Message
+            spravne_zadani = False
         End Try
 
         ' Reached when the edit mode is not listed for the tag class or reading the control
