@@ -131,10 +131,11 @@ Public Class RenamePatternClass
                 Do
 
                     ' Collects every "{...}" token and resumes the search after its closing brace.
-                    ' An unmatched "{" throws here, and tag replacement is skipped.
+                    ' An unmatched "{" ends the search.
                     zac = retVal.IndexOf("{", PocitadloO)
                     If zac <> -1 Then
                         kon = retVal.IndexOf("}", zac)
+                        If kon = -1 Then Exit Do
                         nalezeno = retVal.Substring(zac, 1 + kon - zac)
                         separeted.Add(nalezeno)
                         PocitadloO = kon
