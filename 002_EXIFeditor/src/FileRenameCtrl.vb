@@ -14,7 +14,7 @@ Public Class FileRenameCtrl
 			FlatComboBox2.SelectedIndex = 0
 			Me.FlatComboBox1.Items.AddRange(RenamePattern.GetTagVariables)
 			FlatComboBox1.SelectedIndex = 0
-			TextBox2.SelectionStart = TextBox2.Text.Length - 1
+			TextBox2.SelectionStart = TextBox2.Text.Length
 
 			ZmenaNahledu()
 		Catch ex As Exception
