@@ -54,6 +54,8 @@ Partial Public Class Form1
 
         Catch ex As Exception
             StatusBar.Text = ex.Message
+        Finally
+            ByteEditor_frmn.Dispose()
         End Try
     End Sub
 
@@ -306,7 +308,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ShowInBrowserToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowInBrowserToolStripMenuItem.Click
-        System.Diagnostics.Process.Start(GetPosition)
+        Dim url As String = GetPosition()
+        If url <> "" Then System.Diagnostics.Process.Start(url)
     End Sub
 
     Private Function GetPosition() As String
@@ -379,9 +382,8 @@ Partial Public Class Form1
         Dim tempDIR As String = ""
 
         Try
-            ' GetTempFileName creates an empty file in the temp directory; only its directory
-            ' is used here.
-            tempDIR = Path.GetDirectoryName(Path.GetTempFileName)
+            ' GetTempPath gives the user's temp folder.
+            tempDIR = Path.GetTempPath
 
             For Each DeleteFileName As String In Directory.GetFiles(tempDIR, My.Application.Info.ProductName & "*")
                 Try
