@@ -66,6 +66,7 @@ Public Class FillInfoHTML
 
             My.Computer.FileSystem.WriteAllText(vysledek, HTMLsoubor, False)
         Catch ex As Exception
+            vysledek = ""
 
         End Try
 
@@ -128,10 +129,10 @@ Public Class FillInfoHTML
             For Each veta In my_MD.Values
                 If veta.TagClass.ToUpper = tmpstr Then
                     vysledek += "<tr>"
-                    vysledek += String.Format("<td class=""bunka"" title=""{1}"">{0}</td>", veta.Tag, veta.Description)
-                    vysledek += String.Format("<td class=""bunka"" >{0}</td>", veta.Name)
-                    vysledek += String.Format("<td class=""bunka"" >{0}</td>", veta.Type)
-                    vysledek += String.Format("<td class=""bunka"" >{0}</td>", EXIFeditor.Metadata.GetStringValue(veta))
+                    vysledek += String.Format("<td class=""bunka"" title=""{1}"">{0}</td>", System.Net.WebUtility.HtmlEncode(veta.Tag), System.Net.WebUtility.HtmlEncode(veta.Description))
+                    vysledek += String.Format("<td class=""bunka"" >{0}</td>", System.Net.WebUtility.HtmlEncode(veta.Name))
+                    vysledek += String.Format("<td class=""bunka"" >{0}</td>", System.Net.WebUtility.HtmlEncode(veta.Type))
+                    vysledek += String.Format("<td class=""bunka"" >{0}</td>", System.Net.WebUtility.HtmlEncode(EXIFeditor.Metadata.GetStringValue(veta)))
                     vysledek += "</tr>"
                     pocet += 1
                 End If
@@ -176,7 +177,9 @@ Public Class FillInfoHTML
                 sw.Write(vystup)
                 sw.Close() : sw = Nothing
             Case ".HTML"
-                IO.File.Copy(CreateReport, p.FileName, True)
+                Dim rep As String = CreateReport()
+                If rep = "" Then Exit Sub
+                IO.File.Copy(rep, p.FileName, True)
             Case ".XML"
                 xw = New Xml.XmlTextWriter(p.FileName, System.Text.Encoding.UTF8)
                 With xw
