@@ -155,7 +155,7 @@ Public Class NewExifTag
             End Select
             StatusBar1.Text = ""
         Catch ex As Exception
-            StatusBar1.Text = ex.Message
+            StatusBarPanel1.Text = ex.Message
         End Try
 
 
@@ -176,7 +176,7 @@ Public Class NewExifTag
                 End If
             End With
         Catch ex As Exception
-            StatusBar1.Text = ex.Message
+            StatusBarPanel1.Text = ex.Message
         Finally
             myBEditor.Dispose()
         End Try
@@ -248,7 +248,7 @@ Public Class NewExifTag
             FlatComboBox1.SelectedIndex = 0
             StatusBarPanel1.Text = String.Format(MDXML.Get_MessagesByID(58, ""), FlatComboBox1.Items.Count)
         Catch ex As Exception
-
+            StatusBarPanel1.Text = ex.Message
         End Try
         Cursor.Current = Cursors.Default
     End Sub
@@ -336,7 +336,7 @@ Public Class NewExifTag
             ' AddNewTag.
             DialogResult = Windows.Forms.DialogResult.OK
         Catch ex As Exception
-            StatusBar1.Text = ex.Message
+            StatusBarPanel1.Text = ex.Message
         End Try
     End Sub
     Private Sub BindSelectedTag()
@@ -356,7 +356,7 @@ Public Class NewExifTag
             NewTag.ValueNew = GetNewValue(NewTag.TagClass)
 
         Catch ex As Exception
-            StatusBar1.Text = ex.Message
+            StatusBarPanel1.Text = ex.Message
         End Try
     End Sub
 
