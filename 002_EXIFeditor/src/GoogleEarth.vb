@@ -43,7 +43,9 @@ Public Class GoogleEarth
             writer.Close()
 
         Catch ex As Exception
-
+            ret = ""
+        Finally
+            writer.Close()
         End Try
 
         Return ret
@@ -54,6 +56,7 @@ Public Class GoogleEarth
         Dim KML_pozicovnik As String = ""
         Dim KMZ_pozicovnik As ICSharpCode.SharpZipLib.Zip.ZipEntry = Nothing
         Dim KML_soubor As FileStream = Nothing
+        Dim noveKmz As ICSharpCode.SharpZipLib.Zip.ZipOutputStream = Nothing
 
         Try
             'ziskani jmena souboru:
@@ -63,7 +66,7 @@ Public Class GoogleEarth
             KML_pozicovnik = GetKMLFile(GPS, Comment, MD)
 
             'Vytvoreni souboru .KMZ z KML souboru
-            Dim noveKmz As New ICSharpCode.SharpZipLib.Zip.ZipOutputStream(File.Create(ret))
+            noveKmz = New ICSharpCode.SharpZipLib.Zip.ZipOutputStream(File.Create(ret))
             noveKmz.SetLevel(9)
             KML_soubor = File.OpenRead(KML_pozicovnik)
             Dim buffer(KML_soubor.Length - 1) As Byte
@@ -78,7 +81,10 @@ Public Class GoogleEarth
             noveKmz.Close()
 
         Catch ex As Exception
-
+            ret = ""
+        Finally
+            If KML_soubor IsNot Nothing Then KML_soubor.Close()
+            If noveKmz IsNot Nothing Then noveKmz.Close()
         End Try
 
         Return ret
@@ -102,6 +108,10 @@ Public Class GoogleEarth
                     Exit For
                 End If
             Next
+            If Path.GetExtension(kml_filename).ToLower <> ".kml" Then
+                ziphelp.Close()
+                Return ret
+            End If
 
             'extrakce na tempdir
             Dim tempDir As String = Path.GetFullPath(Path.GetTempPath)
@@ -122,6 +132,8 @@ Public Class GoogleEarth
 
         Catch ex As Exception
 
+        Finally
+            If ziphelp IsNot Nothing Then ziphelp.Close()
         End Try
 
         Return ret
@@ -184,7 +196,7 @@ Public Class GoogleEarth
 
             If jemnepozicovnik.Length = 3 Then
                 'altitude
-                ret.GPSAltitude = CDbl(jemnepozicovnik(2))
+                ret.GPSAltitude = Math.Abs(CDbl(jemnepozicovnik(2)))
                 If CDbl(jemnepozicovnik(2)) < 0 Then
                     ret.GPSAltitudeRef = 1
                 Else
@@ -196,7 +208,10 @@ Public Class GoogleEarth
             System.Threading.Thread.CurrentThread.CurrentCulture = thr_curr
 
         Catch ex As Exception
-
+            ret = Nothing
+        Finally
+            If xmlRead IsNot Nothing Then xmlRead.Close()
+            If thr_curr IsNot Nothing Then System.Threading.Thread.CurrentThread.CurrentCulture = thr_curr
         End Try
 
         Return ret

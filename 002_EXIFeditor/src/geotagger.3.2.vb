@@ -137,6 +137,7 @@ Partial Public Class geotagger
         End If
         ' This runs even if the options dialog was cancelled.
         ZobrazPredvolby()
+        f.Dispose()
     End Sub
 
     Private Sub save_btn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles save_btn.Click
@@ -155,6 +156,7 @@ Partial Public Class geotagger
         Dim log As Metadata.Log
         Dim lObjects As New ArrayList
         Dim st As String
+        Dim SaveFailed As Boolean = False
         Dim PhotoInfoData As PhotoInfo
         Dim GPSRef As String, GPSData As String
         Dim MDR As MDXMLclass.metadataRow
@@ -170,6 +172,7 @@ Partial Public Class geotagger
         m = New Hashtable  'list of metadata originally in photo
 
         'check only if options GPS or Other Metadata are enabled
+        Try
         With f
             If .ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
 
@@ -228,7 +231,7 @@ Partial Public Class geotagger
                             p.Add(ExifInfo)
 
 
-                            v = Metadata.GetRationalFromDouble(Convert.ToDouble(PhotoInfoData.Altitude))
+                            v = Metadata.GetRationalFromDouble(Math.Abs(Convert.ToDouble(PhotoInfoData.Altitude)))
                             ExifInfo = New PopisZmen("6", "EXIF.GPSInfo.GPSAltitude", T_Rational, Nothing, v, Nothing)
                             p.Add(ExifInfo)
                         End If
@@ -261,6 +264,7 @@ Partial Public Class geotagger
                             PhotoInfoData.IsChanged = False
                             n.photoinfo = PhotoInfoData
                         Else
+                            SaveFailed = True
                             n.status_img = GetPictureStatus(StatusIcon.ErrorOnSave)
                             n.log = st
                         End If
@@ -282,13 +286,15 @@ Partial Public Class geotagger
 
             Next
         End With
+        Finally
+            f.Dispose()
+        End Try
 
         progress.Value = 0
 
-        ' st holds only the log of the last photo written, so earlier failures show up only in
-        ' their own rows. If no photo was changed, st is still Nothing, which VB treats as equal
-        ' to "", and the success message is shown.
-        If st = "" Then
+        ' SaveFailed is set by a failure in any photo, not only the last one. If no photo was
+        ' changed, it stays False and the success message is shown.
+        If Not SaveFailed Then
             status.Image = CType(My.Resources.Information16, System.Drawing.Image)
             status.Text = MDXML.Get_MessagesByID(4)
         Else
@@ -452,10 +458,10 @@ Partial Public Class geotagger
             SelectedPointCoord.Latitude = PointCoord.Latitude
             SelectedPointCoord.Longitude = PointCoord.Longitude
 
-            ' Both coordinates must be nonzero. Latitude 0 with longitude 0 is treated as "no
+            ' At least one coordinate must be nonzero. Latitude 0 with longitude 0 is treated as "no
             ' position", as in ToolStripMenuItem7.
-            ShowOnMapToolStripMenuItem.Enabled = SelectedPointCoord.Latitude <> 0 And SelectedPointCoord.Longitude <> 0
-            ShowOnMapBtn.Enabled = SelectedPointCoord.Latitude <> 0 And SelectedPointCoord.Longitude <> 0
+            ShowOnMapToolStripMenuItem.Enabled = SelectedPointCoord.Latitude <> 0 Or SelectedPointCoord.Longitude <> 0
+            ShowOnMapBtn.Enabled = SelectedPointCoord.Latitude <> 0 Or SelectedPointCoord.Longitude <> 0
         Catch ex As Exception
 
         End Try

@@ -129,7 +129,7 @@ Partial Public Class geotagger
             Else
                 'jinak je chosenNode.Tag = SelectedTrack
                 TrackSelected = True ' ... jinak se kliklo primo na jeden Track z GPX
-                Me.SelectedTrack = chosenNode.Tag
+                If chosenNode.Tag IsNot Nothing Then Me.SelectedTrack = chosenNode.Tag
                 ' The first track point becomes the map center. A track with no points throws here
                 ' and is handled below.
                 pt = CType(Me.SelectedTrack.TrackPoints(0), GPXUtilClass.GPXTrkPoint)
@@ -224,6 +224,7 @@ Partial Public Class geotagger
         ' afterwards.
         gpxclass.RemoveGPX(GPXfilenameSelected)
         remove_now = gpstree.SelectedNode
+        If remove_now Is Nothing Then Exit Sub
         ' A track or point node climbs to its level-0 file node, so the whole file subtree is
         ' removed.
         While remove_now.Level <> 0
@@ -402,6 +403,8 @@ Partial Public Class geotagger
             TrackSelected = False
             DisplayTracksInTree()
         Catch ex As Exception
+            status.Text = ex.Message
+            status.Image = My.Resources._16_message_warn
         End Try
     End Sub
 
