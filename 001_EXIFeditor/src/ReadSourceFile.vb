@@ -53,7 +53,6 @@ Public Class ReadSourceFile
         Dim xNode As XmlNode = Nothing
         Dim selectedFN As String = ""
         Dim photoCount As Integer = 1
-        Dim ConsoleKey As ConsoleKeyInfo = Nothing
         Dim selectedNumber As Integer = 0
         Try
             xdoc = New XmlDocument
