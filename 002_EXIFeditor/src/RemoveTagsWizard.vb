@@ -489,7 +489,6 @@ Public Class RemoveTagsWizard
         Dim tagname As String
         Dim seznam As New Hashtable
         Dim vstup As String
-        Dim index_smazat As Integer = 0
 
         tagname = FlatComboBox2.Text.Trim
         s_tagy = ""
