@@ -53,7 +53,6 @@ Partial Public Class Form1
         For i As Integer = 0 To filelist.Items.Count - 1
             If CType(filelist.Items(i), ComboboxItem_ex).Hodnota = FileNameWithoutPath Then index = i
         Next
-        FileNameWithoutPath = Path.GetFileName(FileNameWithoutPath)
         filelist.SelectedIndex = index
 
         ' Navigation and remove commands are enabled only while the list has entries.
