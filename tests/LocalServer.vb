@@ -31,11 +31,8 @@ Public Class LocalServer
                 Requests.Add(ctx.Request.RawUrl)
                 If Body Is Nothing Then
                     ctx.Response.StatusCode = 404
-                ElseIf Chunked Then
-                    ctx.Response.SendChunked = True
-                    ctx.Response.OutputStream.Write(Body, 0, Body.Length)
                 Else
-                    ctx.Response.ContentLength64 = Body.Length
+                    If Chunked Then ctx.Response.SendChunked = True Else ctx.Response.ContentLength64 = Body.Length
                     ctx.Response.OutputStream.Write(Body, 0, Body.Length)
                 End If
                 ctx.Response.Close()
