@@ -120,10 +120,10 @@ Public Class FillInfoHTML
             For Each m As MD_row In my_MD.Values
                 If m.TagClass.ToUpper = txt Then
                     ret &= "<tr>"
-                    ret &= String.Format("<td class=""bunka"" title=""{1}"">{0}</td>", HtmlText(m.Tag), HtmlText(m.Description))
-                    ret &= String.Format("<td class=""bunka"" >{0}</td>", HtmlText(m.Name))
-                    ret &= String.Format("<td class=""bunka"" >{0}</td>", HtmlText(m.Type))
-                    ret &= String.Format("<td class=""bunka"" >{0}</td>", HtmlText(GetStringValue(m)))
+                    ret &= String.Format("<td class=""bunka"" title=""{1}"">{0}</td>", System.Net.WebUtility.HtmlEncode(m.Tag), System.Net.WebUtility.HtmlEncode(m.Description))
+                    ret &= String.Format("<td class=""bunka"" >{0}</td>", System.Net.WebUtility.HtmlEncode(m.Name))
+                    ret &= String.Format("<td class=""bunka"" >{0}</td>", System.Net.WebUtility.HtmlEncode(m.Type))
+                    ret &= String.Format("<td class=""bunka"" >{0}</td>", System.Net.WebUtility.HtmlEncode(GetStringValue(m)))
                     ret &= "</tr>"
                     pocet += 1
                 End If
@@ -139,10 +139,6 @@ Public Class FillInfoHTML
         vysl.HTML = ret
         vysl.Pocet = pocet
         Return vysl
-    End Function
-
-    Private Function HtmlText(ByVal v As Object) As String
-        Return System.Net.WebUtility.HtmlEncode(Convert.ToString(v))
     End Function
 
     Private Structure Vysledky
