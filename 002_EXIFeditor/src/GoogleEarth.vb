@@ -108,10 +108,7 @@ Public Class GoogleEarth
                     Exit For
                 End If
             Next
-            If Path.GetExtension(kml_filename).ToLower <> ".kml" Then
-                ziphelp.Close()
-                Return ret
-            End If
+            If Path.GetExtension(kml_filename).ToLower <> ".kml" Then Return ret
 
             'extrakce na tempdir
             Dim tempDir As String = Path.GetFullPath(Path.GetTempPath)
