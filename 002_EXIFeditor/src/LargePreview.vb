@@ -111,8 +111,8 @@ Public Class LargePreview
         If (im.Height > newHeight) Or (im.Width > W) Then
             'first check which is larger - width or height
             If im.Width > im.Height Then
-                ' Scale uses the larger of the width and height ratios: a 3000x2000 image into 1920x1200
-                ' gives 1.667, so the form is 1750x1150 after the 50 pixel margin.
+                ' Scale uses the larger of the width and height ratios: a 3000x2000 image into
+                ' 1920x1200 gives 1.667, so the form is 1750x1150 after the 50 pixel margin.
                 pProp = Math.Max(im.Width / W, im.Height / newHeight)
                 Me.Height = CInt(im.Height / pProp) - 50
                 Me.Width = CInt(im.Width / pProp) - 50
