@@ -86,22 +86,22 @@ Friend Class EditModification
 
     Private Sub GlassButton3_Click(sender As Object, e As EventArgs) Handles GlassButton3.Click
         Using dlg As New OpenAdvancedFeatures
-        With dlg
-            .Maska = TextBox6.Text
+            With dlg
+                .Maska = TextBox6.Text
 
-            ' Only date and string types pick a mode; other types leave the dialog's default mode.
-            Select Case TextBox3.Text
-                Case Metadata.T_Date
-                    .Mode = OpenAdvancedFeatures.Rezimy.Datum
-                Case Metadata.T_String
-                    .Mode = OpenAdvancedFeatures.Rezimy.Text
-            End Select
+                ' Only date and string types pick a mode; other types leave the dialog's default mode.
+                Select Case TextBox3.Text
+                    Case Metadata.T_Date
+                        .Mode = OpenAdvancedFeatures.Rezimy.Datum
+                    Case Metadata.T_String
+                        .Mode = OpenAdvancedFeatures.Rezimy.Text
+                End Select
 
-            .Hodnota = TextBox6.Text
-            ' The mask is copied back only on OK; cancelling keeps the current mask.
-            If Not .ShowDialog() = Windows.Forms.DialogResult.OK Then Return
-            TextBox6.Text = .Hodnota
-        End With
+                .Hodnota = TextBox6.Text
+                ' The mask is copied back only on OK; cancelling keeps the current mask.
+                If Not .ShowDialog() = Windows.Forms.DialogResult.OK Then Return
+                TextBox6.Text = .Hodnota
+            End With
         End Using
     End Sub
 

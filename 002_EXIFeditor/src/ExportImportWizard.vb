@@ -727,20 +727,20 @@ Public Class ExportImportWizard
             ' still exist at its exported path.
             For Each souborQ As String In soubory_v_XML.Keys
                 Try
-                MD = New EXIFeditor.Metadata(souborQ)
-                MD.ReadAllMetadata()
-                TagsUE = New ArrayList
-                ' pozor: pokud importuji jmeno autora pomoci EFixu, musi byt v importovaném souboru uvedeny
-                ' i data o top hierarchii ... jinak se nejmeno importovat nepodari
-                For Each import_tag In soubory_v_XML(souborQ)
-                    ' Tags whose type is UNDEFINED, in any letter case, are never imported.
-                    If Not import_tag.Type.ToUpper = "UNDEFINED" Then
-                        PopisZmen = New EXIFeditor.PopisZmen(CStr(import_tag.ID), import_tag.TagClass & "." & import_tag.Name, import_tag.Type, Nothing, import_tag.ValueNew, Nothing)
-                        TagsUE.Add(PopisZmen)
-                    End If
-                Next
-                resultTag = MD.ZapsatBezRekomprese(TagsUE, True, "", "", System.Windows.Media.Imaging.TiffCompressOption.None)
-                ZobrazVysledek(souborQ, resultTag)
+                    MD = New EXIFeditor.Metadata(souborQ)
+                    MD.ReadAllMetadata()
+                    TagsUE = New ArrayList
+                    ' pozor: pokud importuji jmeno autora pomoci EFixu, musi byt v importovaném souboru uvedeny
+                    ' i data o top hierarchii ... jinak se nejmeno importovat nepodari
+                    For Each import_tag In soubory_v_XML(souborQ)
+                        ' Tags whose type is UNDEFINED, in any letter case, are never imported.
+                        If Not import_tag.Type.ToUpper = "UNDEFINED" Then
+                            PopisZmen = New EXIFeditor.PopisZmen(CStr(import_tag.ID), import_tag.TagClass & "." & import_tag.Name, import_tag.Type, Nothing, import_tag.ValueNew, Nothing)
+                            TagsUE.Add(PopisZmen)
+                        End If
+                    Next
+                    resultTag = MD.ZapsatBezRekomprese(TagsUE, True, "", "", System.Windows.Media.Imaging.TiffCompressOption.None)
+                    ZobrazVysledek(souborQ, resultTag)
                 Catch ex As Exception
                     ZobrazVysledek(souborQ, ex.Message)
                 End Try
@@ -771,17 +771,17 @@ Public Class ExportImportWizard
             ' Targets are the photos left on page 3, and the same tags are written to each one.
             For Each f_soubor As String In vybrane_soubory
                 Try
-                MD = New EXIFeditor.Metadata(f_soubor)
-                MD.ReadAllMetadata()
-                TagsUE = New ArrayList
-                For Each import_tag In tagList
-                    If Not import_tag.Type.ToUpper = "UNDEFINED" Then
-                        PopisZmen = New EXIFeditor.PopisZmen(CStr(import_tag.ID), import_tag.TagClass & "." & import_tag.Name, import_tag.Type, Nothing, import_tag.ValueNew, Nothing)
-                        TagsUE.Add(PopisZmen)
-                    End If
-                Next
-                resultTag = MD.ZapsatBezRekomprese(TagsUE, True, "", "", System.Windows.Media.Imaging.TiffCompressOption.None)
-                ZobrazVysledek(f_soubor, resultTag)
+                    MD = New EXIFeditor.Metadata(f_soubor)
+                    MD.ReadAllMetadata()
+                    TagsUE = New ArrayList
+                    For Each import_tag In tagList
+                        If Not import_tag.Type.ToUpper = "UNDEFINED" Then
+                            PopisZmen = New EXIFeditor.PopisZmen(CStr(import_tag.ID), import_tag.TagClass & "." & import_tag.Name, import_tag.Type, Nothing, import_tag.ValueNew, Nothing)
+                            TagsUE.Add(PopisZmen)
+                        End If
+                    Next
+                    resultTag = MD.ZapsatBezRekomprese(TagsUE, True, "", "", System.Windows.Media.Imaging.TiffCompressOption.None)
+                    ZobrazVysledek(f_soubor, resultTag)
                 Catch ex As Exception
                     ZobrazVysledek(f_soubor, ex.Message)
                 End Try

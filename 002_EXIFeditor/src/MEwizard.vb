@@ -442,37 +442,37 @@ Public Class MEwizard
                     My.Application.DoEvents()
                     dgv.Refresh()
                     Try
-                    md = New EXIFeditor.Metadata(.filename_fullpath, MDXML.GetMetadataDatatable)
-                    md.ReadAllMetadata()
-                    seznamRadku = md.y
-                    aaaa.Clear()
+                        md = New EXIFeditor.Metadata(.filename_fullpath, MDXML.GetMetadataDatatable)
+                        md.ReadAllMetadata()
+                        seznamRadku = md.y
+                        aaaa.Clear()
 
-                    'nastavit hodnotu zmen
-                    For Each s As EXIFeditor.PopisZmen In SeznamZmen
-                        ' Change names are stored as "class.name" and looked up without the class
-                        ' in the file's metadata table.
-                        row = seznamRadku(EXIFeditor.Metadata.BezClass(s.Nazev))
-                        ' Each change is rebuilt per file so it carries that file's current value
-                        ' as the old value.
-                        VyskladaneZmeny = New EXIFeditor.PopisZmen(s.Tag, s.Nazev, s.Type, row.Value, s.NovaHodnota, s.AdvancedFeature)
-                        aaaa.Add(VyskladaneZmeny)
-                    Next
+                        'nastavit hodnotu zmen
+                        For Each s As EXIFeditor.PopisZmen In SeznamZmen
+                            ' Change names are stored as "class.name" and looked up without the class
+                            ' in the file's metadata table.
+                            row = seznamRadku(EXIFeditor.Metadata.BezClass(s.Nazev))
+                            ' Each change is rebuilt per file so it carries that file's current value
+                            ' as the old value.
+                            VyskladaneZmeny = New EXIFeditor.PopisZmen(s.Tag, s.Nazev, s.Type, row.Value, s.NovaHodnota, s.AdvancedFeature)
+                            aaaa.Add(VyskladaneZmeny)
+                        Next
 
-                    'zapsat do souboru
-                    vysledek = md.ZapsatBezRekomprese(aaaa, True, "", "", System.Windows.Media.Imaging.TiffCompressOption.None)
-                    hlaska = funkce.LogComplete(vysledek)
-                    ' An empty string from LogComplete means the write succeeded.
-                    If hlaska = "" Then
-                        'ok
-                        .result = "OK"
-                        .status = "finished"
-                        .icon = ms3.GetBuffer
-                    Else
-                        'error
-                        .result = String.Format("error: ({0})", hlaska)
-                        .status = "finished"
-                        .icon = ms_error.GetBuffer
-                    End If
+                        'zapsat do souboru
+                        vysledek = md.ZapsatBezRekomprese(aaaa, True, "", "", System.Windows.Media.Imaging.TiffCompressOption.None)
+                        hlaska = funkce.LogComplete(vysledek)
+                        ' An empty string from LogComplete means the write succeeded.
+                        If hlaska = "" Then
+                            'ok
+                            .result = "OK"
+                            .status = "finished"
+                            .icon = ms3.GetBuffer
+                        Else
+                            'error
+                            .result = String.Format("error: ({0})", hlaska)
+                            .status = "finished"
+                            .icon = ms_error.GetBuffer
+                        End If
                     Catch ex As Exception
                         .result = String.Format("error: ({0})", ex.Message)
                         .status = "finished"
