@@ -432,43 +432,43 @@ Public Class MEwizard
                     dgv.Refresh()
 
                     Try
-                    'prepare metadata
-                    MD_exif = New Metadata(.filename_fullpath, MDXML.GetMetadataDatatable)
-                    MD_exif.ReadAllMetadata()
-                    ' g is keyed by tag name as returned by Metadata.BezClass, not by the full
-                    ' "Class.Name" stored in Nazev.
-                    MD_temp = MD_exif.g
+                        'prepare metadata
+                        MD_exif = New Metadata(.filename_fullpath, MDXML.GetMetadataDatatable)
+                        MD_exif.ReadAllMetadata()
+                        ' g is keyed by tag name as returned by Metadata.BezClass, not by the full
+                        ' "Class.Name" stored in Nazev.
+                        MD_temp = MD_exif.g
 
-                    'prepare seznam_zmen
-                    Pom_seznam_zmen.Clear()
-                    For Each zm As PopisZmen In SeznamZmen
-                        ' SeznamZmen is shared by all files and is never changed here. Each file
-                        ' gets its own copy that carries that file's current value as the old
-                        ' value.
-                        MD_zmen = CType(MD_temp(Metadata.BezClass(zm.Nazev)), Metadata.MD_row)
-                        zmena = New PopisZmen(zm.Tag, zm.Nazev, zm.Type, MD_zmen.Value, zm.NovaHodnota, zm.AdvancedFeature)
-                        Pom_seznam_zmen.Add(zmena)
-                    Next
+                        'prepare seznam_zmen
+                        Pom_seznam_zmen.Clear()
+                        For Each zm As PopisZmen In SeznamZmen
+                            ' SeznamZmen is shared by all files and is never changed here. Each file
+                            ' gets its own copy that carries that file's current value as the old
+                            ' value.
+                            MD_zmen = CType(MD_temp(Metadata.BezClass(zm.Nazev)), Metadata.MD_row)
+                            zmena = New PopisZmen(zm.Tag, zm.Nazev, zm.Type, MD_zmen.Value, zm.NovaHodnota, zm.AdvancedFeature)
+                            Pom_seznam_zmen.Add(zmena)
+                        Next
 
-                    'Zapiseme zmeny
-                    seznam_pom = MD_exif.ZapsatBezRekomprese(Pom_seznam_zmen, True, "", "", System.Windows.Media.Imaging.TiffCompressOption.None)
-                    rpt = funkce.LogComplete(seznam_pom)
+                        'Zapiseme zmeny
+                        seznam_pom = MD_exif.ZapsatBezRekomprese(Pom_seznam_zmen, True, "", "", System.Windows.Media.Imaging.TiffCompressOption.None)
+                        rpt = funkce.LogComplete(seznam_pom)
 
-                    ' An empty log means every change was written. Any text is shown as the error
-                    ' for this file.
-                    If rpt = "" Then
-                        With dr
-                            .result = "OK"
-                            .status = "finished"
-                            .icon = ImgComplete.GetBuffer()
-                        End With
-                    Else
-                        With dr
-                            .result = String.Format("error: ({0})", rpt)
-                            .status = "finished"
-                            .icon = ImgFailed.GetBuffer()
-                        End With
-                    End If
+                        ' An empty log means every change was written. Any text is shown as the error
+                        ' for this file.
+                        If rpt = "" Then
+                            With dr
+                                .result = "OK"
+                                .status = "finished"
+                                .icon = ImgComplete.GetBuffer()
+                            End With
+                        Else
+                            With dr
+                                .result = String.Format("error: ({0})", rpt)
+                                .status = "finished"
+                                .icon = ImgFailed.GetBuffer()
+                            End With
+                        End If
 
                     Catch exSoubor As Exception
                         .result = String.Format("error: ({0})", exSoubor.Message)
