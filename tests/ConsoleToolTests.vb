@@ -67,6 +67,11 @@ Public Class ConsoleToolTests
         Assert.Equal("Jan", z.NovaHodnota)
         Assert.Equal("<<$SAA;""Jan""", z.AdvancedFeature)
         Assert.Equal("Contoso", DirectCast(back(0), PopisZmen).NovaHodnota)
+        ' a file holding other types than a change list's is not read
+        Using fs As New FileStream(fn, FileMode.Create)
+            Call New SoapFormatter().Serialize(fs, New ArrayList From {New Drawing.Point(1, 2)})
+        End Using
+        Assert.Empty(New ReadSourceFile(fn).GetModificationList())
     End Sub
 
     <Fact>

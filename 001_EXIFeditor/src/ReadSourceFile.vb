@@ -35,6 +35,7 @@ Public Class ReadSourceFile
         Dim formatter As SoapFormatter
         Dim fs As Stream = Nothing
         formatter = New SoapFormatter
+        formatter.Binder = New ChangeListBinder
 
         Try
             fs = New FileStream(SourceFile, FileMode.Open)
@@ -142,4 +143,13 @@ Public Class ReadSourceFile
     End Function
 
 
+End Class
+
+''' <summary>Binds only the types a saved change list holds (SOAPbinder.ChangeListType).</summary>
+Friend Class ChangeListBinder
+    Inherits Runtime.Serialization.SerializationBinder
+
+    Public Overrides Function BindToType(assemblyName As String, typeName As String) As Type
+        Return SOAPbinder.ChangeListType(Type.GetType(String.Format("{0}, {1}", typeName, assemblyName)))
+    End Function
 End Class

@@ -21,10 +21,21 @@ Public Class SOAPbinder
                 Return System.Type.GetType("EXIFeditor.PopisZmen")
 
             Case Else
-                Return System.Type.GetType(String.Format("{0}, {1}", typeName, assemblyName))
+                Return ChangeListType(System.Type.GetType(String.Format("{0}, {1}", typeName, assemblyName)))
 
         End Select
 
+    End Function
+
+    ''' <summary>
+    ''' A change list holds only the list, its records and their values (text, dates, numbers and
+    ''' arrays of them); any other type stops the reading.
+    ''' </summary>
+    Public Shared Function ChangeListType(t As Type) As Type
+        Dim value As Type = If(t IsNot Nothing AndAlso t.IsArray, t.GetElementType, t)
+        If t Is GetType(ArrayList) OrElse t Is GetType(PopisZmen) OrElse (value IsNot Nothing AndAlso (value.IsPrimitive OrElse
+            value Is GetType(String) OrElse value Is GetType(Date) OrElse value Is GetType(Decimal) OrElse value Is GetType(Object))) Then Return t
+        Throw New System.Runtime.Serialization.SerializationException(String.Format("Not a change list type: {0}", t))
     End Function
 
 End Class
