@@ -7,8 +7,8 @@ Public Class OvladaciPrvky
 
     ''' <summary>
     ''' Builds the control matching MDR.EditControl and returns it. Unless AllowMultiEditControl is
-    ''' set, the previous control is removed so only one exists. Errors are swallowed and whatever
-    ''' EditControl holds is returned.
+    ''' set, the previous control is removed so only one exists. On an error the control being built
+    ''' is removed and the error is thrown to the caller.
     ''' </summary>
     Public Function CreateSetEditControlNew(ParentControl As Control, MDR As EXIFeditor.Metadata.MD_row, NovaHodnota As Object, MyLocation As Point, MySize As Size, PouzeProCteni As Boolean, Optional AllowMultiEditControl As Boolean = False) As Object
         Try
@@ -130,7 +130,7 @@ Public Class OvladaciPrvky
                         .Anchor = AnchorStyles.Left Or AnchorStyles.Top Or AnchorStyles.Right
                         If MDR.ValueNew Is Nothing Then
                             ' CULng throws on negative or non-numeric values. The Catch then
-                            ' returns the control without a value or Tag.
+                            ' removes the control and throws the error on.
                             .Value = CULng(MDR.Value)
                         Else
                             .Value = CULng(MDR.ValueNew)
@@ -142,7 +142,14 @@ Public Class OvladaciPrvky
             End Select
 
         Catch ex As Exception
-            ' prozatím jej neřeším. 
+            ' A value the editor cannot take is not shown as its default: the half-built editor
+            ' goes and the caller gets the error.
+            If Not EditControl Is Nothing Then
+                ParentControl.Controls.Remove(EditControl)
+                CType(EditControl, Control).Dispose()
+                EditControl = Nothing
+            End If
+            Throw
         End Try
 
         Return EditControl
