@@ -625,5 +625,14 @@ Public Class MainWindowTests
         Dim product = Assembly.GetEntryAssembly.GetCustomAttribute(Of AssemblyProductAttribute).Product
         Assert.Equal({"Metadata of the file " & fn & " exported by " & product, "Fields are separated by semicolons (;).", "",
                       "----- start of data -----", "----- end of data -----"}, File.ReadAllLines(fn))  ' messages 8, 9, 10, 12, 11
+        ' an XML export cancelled at its scope dialog writes no file
+        Using f = Shown()
+            Listed(f, "a.jpg")
+            Dim xml = TempFile(".xml")
+            Answer(Press("OK"), ChooseFile(xml), Press("Cancel"))
+            f.ExportimportToolStripMenuItem.PerformClick()
+            Assert.Equal(funkce.MDXML.Get_MessagesByID(53), f.StatusBar.Text)
+            Assert.False(File.Exists(xml))
+        End Using
     End Sub
 End Class

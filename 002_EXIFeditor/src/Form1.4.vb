@@ -74,6 +74,13 @@ Partial Public Class Form1
     End Sub
 
 
+    ''' <summary>A copy of the picture in the stream, so that it still draws after the stream is closed.</summary>
+    Private Shared Function FullImage(ByVal stream As System.IO.Stream) As Bitmap
+        Using img As Image = System.Drawing.Image.FromStream(stream)
+            Return New Bitmap(img)
+        End Using
+    End Function
+
     Private Sub NacteniDat(ByVal s As String)
         Dim penize As Boolean = False
 
@@ -118,8 +125,15 @@ Partial Public Class Form1
 
         nahledObrazek = EXIFeditor.Metadata.GetThumnailImage(s, False, 300, 200)
         If My.Settings.ShowFullPictureInPreview Then
-            If plnyObrazek Is Nothing Then plnyObrazek = System.Drawing.Image.FromStream(stream)
-            nahled.Image = plnyObrazek
+            Try
+                If plnyObrazek Is Nothing Then plnyObrazek = FullImage(stream)
+                nahled.Image = plnyObrazek
+            Catch ex As Exception
+                ' As below: a file that does not decode may be dropped from the list.
+                If MsgBox(String.Format(MDXML.Get_MessagesByID(90), s, ex.Message), MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, MDXML.Get_MessagesByID(31)) = MsgBoxResult.Yes Then
+                    filelist.Items.RemoveAt(filelist.SelectedIndex)
+                End If
+            End Try
         Else
 
             ' A full decode is attempted only when there is no thumbnail. If it fails, the user
@@ -127,7 +141,7 @@ Partial Public Class Form1
             If nahledObrazek Is Nothing Then
 
                 Try
-                    If plnyObrazek Is Nothing Then plnyObrazek = System.Drawing.Image.FromStream(stream)
+                    If plnyObrazek Is Nothing Then plnyObrazek = FullImage(stream)
                     nahled.Image = plnyObrazek
                 Catch ex As Exception
                     Dim ifErr1 As System.Exception = ex
@@ -300,12 +314,9 @@ Partial Public Class Form1
     Private Sub Export2XML(ByVal fn As String)
         'vyexportuje EXIF data do xml
 
-        Dim xmltw As Xml.XmlTextWriter
+        Dim xmltw As Xml.XmlTextWriter = Nothing
         Dim eesf As ExportExif_soubory
         Dim flag_All_Files As Boolean = False
-        ' The XmlTextWriter opens the target file as soon as it is constructed, before the user
-        ' picks a scope.
-        xmltw = New Xml.XmlTextWriter(fn, System.Text.Encoding.UTF8)
         eesf = New ExportExif_soubory
         Try
 
@@ -314,6 +325,9 @@ Partial Public Class Form1
                 ' exported.
                 flag_All_Files = eesf.RadioButton1.Checked
                 eesf = Nothing
+                ' The XmlTextWriter opens the target file as soon as it is constructed, so only after
+                ' the user picks a scope.
+                xmltw = New Xml.XmlTextWriter(fn, System.Text.Encoding.UTF8)
                 With xmltw
                     .Formatting = Xml.Formatting.Indented
                     .Indentation = 4
@@ -346,6 +360,8 @@ Partial Public Class Form1
         Catch ex As Exception
             StatusBar.Text = ex.Message
 
+        Finally
+            If xmltw IsNot Nothing Then xmltw.Close()
         End Try
 
     End Sub
@@ -479,7 +495,7 @@ Partial Public Class Form1
             ' fifth. RemoveTag uses the opposite pairing.
             rowSeznamZmen = New EXIFeditor.PopisZmen(RowToAdd.Tag, RowToAdd.TagClass & "." & RowToAdd.Name, RowToAdd.Type, Nothing, RowToAdd.ValueNew, Nothing)
 
-            find_index = TagVSeznamuZmen(Me.Tag)
+            find_index = TagVSeznamuZmen(RowToAdd.Tag)
 
             'Zkontroluje jestli už není v SeznamZmen současní tag přidán, pokud ano, bude změněn, jinak bude přidán
             If find_index = -1 Then
