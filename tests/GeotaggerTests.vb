@@ -63,6 +63,14 @@ Public Class GeotaggerTests
         Assert.Equal(6378137 * 0.02 * Math.PI / 180, g.GetTrackLength(eq), 2)
         Assert.Equal(54972.271, g.GetTrackLength(fb), 2)
         Assert.Equal(6378137 * 0.02 * Math.PI / 180 + 54972.271, g.GetTrackLength(fn), 2)
+        ' a track without a name (GPX allows it) is read, and so is the one after it
+        Dim unnamed = Path.Combine(Path.GetTempPath, Path.GetRandomFileName & ".gpx")
+        Call <gpx xmlns="http://www.topografix.com/GPX/1/1" version="1.1">
+                 <trk><trkseg><trkpt lat="50.10" lon="14.26"><ele>1</ele><time>2024-06-02T08:00:00Z</time></trkpt></trkseg></trk>
+                 <trk><name>Walk</name><trkseg><trkpt lat="50.20" lon="14.36"><ele>1</ele><time>2024-06-02T09:00:00Z</time></trkpt></trkseg></trk>
+             </gpx>.Save(unnamed)
+        g.AddGPX(unnamed)
+        Assert.Equal({"", "Walk"}, g(unnamed).Keys.Cast(Of String).OrderBy(Function(k) k))
     End Sub
 
     <Fact>
@@ -105,6 +113,7 @@ Public Class GeotaggerTests
         Dim g As New GPXUtilClass
         g.AddGPX(f1)
         g.AddGPX(f2)
+        g.AddGPX(WriteGpx())  ' a file with no tracks, added last
         ' as the auto-assign does: the file whose span holds the photo's time, then its nearest point
         Dim photo = Local(#6/2/2024 8:05:00 AM#)
         Assert.Equal(f2, g.isInInterval(photo))
@@ -183,6 +192,15 @@ Public Class GeotaggerTests
         End Try
         Assert.Equal("SW", New WeatherMETAR(New WeatherObservation With {.WindDirection = 240}).GetWindDirString())
         Assert.Equal("N", New WeatherMETAR(New WeatherObservation With {.WindDirection = 350}).GetWindDirString())
+        ' with the weather switched on, the map page the geotagger writes puts up the weather icon
+        Using gt As New geotagger
+            Dim page = Path.Combine(Path.GetTempPath, Path.GetRandomFileName & ".htm")
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            GetType(geotagger).GetField("tmp_file", flags).SetValue(gt, page)
+            GetType(geotagger).GetField("ShowWeather", flags).SetValue(gt, True)
+            GetType(geotagger).GetMethod("CreateAndLoadHTML", flags).Invoke(gt, {New funkce.Coordinate, False})
+            Assert.Contains("  showWeather();", File.ReadAllText(page))
+        End Using
     End Sub
 
     <Fact>

@@ -230,10 +230,9 @@ Public Class GPXUtilClass
 
             For Each node As XmlNode In root.ChildNodes
                 If node.Name.ToLower = "trk" Then
-                    ' A trk without a name element throws at InnerText, which also ends parsing of
-                    ' this file.
+                    ' A trk without a name element (GPX allows it) gets an empty name.
                     Dim nodeName = node.SelectSingleNode("g:name", xdnsm)
-                    mGPXname = nodeName.InnerText
+                    mGPXname = If(nodeName Is Nothing, "", nodeName.InnerText)
                     mTrackArray = New ArrayList
                     For Each child As XmlNode In node.ChildNodes
                         If child.Name.ToLower = "trkseg" Then
@@ -436,7 +435,7 @@ Public Class GPXUtilClass
         Dim inIntervall As Boolean = False
         Try
             ' Returning Nothing from a Boolean function yields False.
-            If Me.TrackPointsCount = 0 Then Return Nothing
+            If Me.GPXTracks(Filename).Count = 0 Then Return Nothing
 
             ' Both bounds are inclusive.
             If (Datum < Me.TrackStartDate(Filename)) Or (Datum > Me.TrackEndDate(Filename)) Then

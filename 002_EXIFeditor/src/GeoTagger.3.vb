@@ -372,6 +372,7 @@ Partial Public Class geotagger
                 ' stay.
                 If TrackSelected Then GpxLoadTrackChange = "displayTrack();"
                 If ShowIcon Then IconOnCenter = "showIcon();"
+                If ShowWeather Then ShowWeatherIcon = "showWeather();"
                 If ShowWiki Then ShowWikiLayer = "showWiki();"
                 If ShowPanoramio Then ShowPanoramioLayer = "showPanoramio();"
 

@@ -345,6 +345,7 @@ Partial Public Class geotagger
                 ' A selected track replaces the all-tracks call, so only one of them is injected.
                 If TrackSelected Then TrackDisplay = "displayTrack();"
                 If ShowIcon Then DisplayIcon = "showIcon();"
+                If ShowWeather Then displayWeather = "showWeather();"
                 If ShowWiki Then displayWiki = "showWiki();"
                 If ShowPanoramio Then displayPanoramio = "showPanoramio();"
                 html = My.Resources.gmaps

@@ -172,7 +172,7 @@ Partial Public Class geotagger
         Dim Row As GPS_files.filesRow
         Dim SearchCoord As funkce.Coordinate
         ' With no track points loaded, the rows are left untouched and only a warning is shown.
-        If Me.gpxclass.TrackPointsCount = 0 Then
+        If Me.gpxclass.GPXdata.Values.Cast(Of Hashtable).All(Function(tracks) tracks.Count = 0) Then
             status.Text = funkce.MDXML.Get_MessagesByID(85, "")
             status.Image = My.Resources._16_message_warn
             Exit Sub

@@ -166,7 +166,7 @@ Partial Public Class geotagger
         Dim count As Integer = 0
         ' With no track points loaded there is nothing to match against, so the method warns and
         ' stops before touching any row.
-        If gpxclass.TrackPointsCount = 0 Then
+        If gpxclass.GPXdata.Values.Cast(Of Hashtable).All(Function(tracks) tracks.Count = 0) Then
             status.Text = MDXML.Get_MessagesByID(85, "")
             status.Image = My.Resources._16_message_warn
             Exit Sub
