@@ -141,6 +141,7 @@ Public Class NewExifTag
                     End With
 
                 Case Metadata.T_Undefined
+                    editMode = EditovaciMod.TextEdit
                     editControl_tb = New TextBox
                     ParentControl.Controls.Add(editControl_tb)
                     With editControl_tb
