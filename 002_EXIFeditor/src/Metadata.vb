@@ -1251,9 +1251,8 @@ Public Class Metadata
                             If Not QueryTemp Is Nothing And Not QueryTemp = "" Then
                                 zaznam = New Log
                                 pz = New PopisZmen(zmena.Tag, zmena.Nazev, zmena.Type, actmdr.Value, zmena.NovaHodnota, zmena.AdvancedFeature)
-                                ' A Nothing result means the tag is removed rather than set.
-                                ' FormatujHodnotuProZapis also returns Nothing when its conversion
-                                ' throws, so a failed conversion removes the tag.
+                                ' A Nothing result means the tag is removed rather than set. A
+                                ' failed conversion throws and is logged as an error below.
                                 Odd = FormatujHodnotuProZapis(Me.myFilename, pz, posMData)
                                 If Odd Is Nothing Then
                                     bmdata.RemoveQuery(QueryTemp)
@@ -1534,7 +1533,7 @@ Public Class Metadata
             End Select
 
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return retval

@@ -1576,8 +1576,8 @@ Public Class Metadata
 
     ''' <summary>
     ''' Date and time values are written as text in the TagTypeFormat of the first definition row
-    ''' with the same Tag number. Any exception also returns Nothing, which the caller treats as a
-    ''' request to remove the tag.
+    ''' with the same Tag number. An exception goes to the caller, which logs the change as an
+    ''' error; only a change without a new value returns Nothing, which removes the tag.
     ''' </summary>
     Private Function FormatujHodnotuProZapis(ByVal Filename As String, ByVal z As PopisZmen, ByVal MData As System.Collections.Hashtable) As Object
         Dim Vys As Object = Nothing
@@ -1603,6 +1603,7 @@ Public Class Metadata
             End Select
 
         Catch ex As Exception
+            Throw
         End Try
         Return Vys
     End Function
