@@ -89,7 +89,7 @@ Public Class WizardTests
                 Dim files = Photos(New Size(64, 48), New Size(64, 48))
                 Dim out = Path.Combine(Path.GetTempPath, Path.GetRandomFileName)
                 Directory.CreateDirectory(out)
-                DataTests.Settings("MyPrefferedTagList") = New StringCollection From {"Authors|171,164"}
+                DataTests.Settings("MyPrefferedTagList") = New StringCollection From {"Authors|171,164", "Make|164"}
                 funkce.SeznamFotek.Clear()
                 funkce.SeznamFotek.AddRange(files)  ' the photos listed in the main window
                 Using w As New RemoveTagsWizard
@@ -108,6 +108,7 @@ Public Class WizardTests
                     w.Wizard1.Next()
                     w.CheckBox4.Checked = True
                     w.CheckBox3.Checked = True
+                    Assert.Equal(2, w.FlatComboBox2.Items.Count)  ' a list of one tag is offered too
                     w.FlatComboBox2.SelectedIndex = 0  ' the saved list "Authors"
                     w.Wizard1.Next()
                     Assert.Equal("Remove metadata - Step 6 of 7", w.Text)

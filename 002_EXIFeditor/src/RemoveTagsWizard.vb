@@ -392,8 +392,8 @@ Public Class RemoveTagsWizard
         Return result
     End Function
     ''' <summary>
-    ''' Presets are stored in settings as "Name|id1,id2,...". Entries without both "|" and "," are
-    ''' not listed, so "Portrait|5" is skipped while "Portrait|5,9" is shown.
+    ''' Presets are stored in settings as "Name|id1,id2,...". Entries without "|" are not listed;
+    ''' a preset of one tag, "Portrait|5", is.
     ''' </summary>
     Private Sub GetMyTagsList()
         Dim tr_text As String = ""
@@ -404,7 +404,7 @@ Public Class RemoveTagsWizard
         FlatComboBox2.Text = ""
 
         For Each s As String In My.Settings.MyPrefferedTagList
-            If s.Contains("|") And s.Contains(",") Then
+            If s.Contains("|") Then
                 tr_text = s.Split("|")(0)
                 tr_data = s.Split("|")(1)
                 tr_combo = New ComboboxItem_ex(tr_text, tr_data)
