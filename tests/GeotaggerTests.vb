@@ -63,14 +63,17 @@ Public Class GeotaggerTests
         Assert.Equal(6378137 * 0.02 * Math.PI / 180, g.GetTrackLength(eq), 2)
         Assert.Equal(54972.271, g.GetTrackLength(fb), 2)
         Assert.Equal(6378137 * 0.02 * Math.PI / 180 + 54972.271, g.GetTrackLength(fn), 2)
-        ' a track without a name (GPX allows it) is read, and so is the one after it
+        ' tracks without a name (GPX allows it) are read, and so is the one after them; the same file
+        ' opened again is read again in its place
         Dim unnamed = Path.Combine(Path.GetTempPath, Path.GetRandomFileName & ".gpx")
         Call <gpx xmlns="http://www.topografix.com/GPX/1/1" version="1.1">
                  <trk><trkseg><trkpt lat="50.10" lon="14.26"><ele>1</ele><time>2024-06-02T08:00:00Z</time></trkpt></trkseg></trk>
+                 <trk><trkseg><trkpt lat="50.15" lon="14.30"><ele>1</ele><time>2024-06-02T08:30:00Z</time></trkpt></trkseg></trk>
                  <trk><name>Walk</name><trkseg><trkpt lat="50.20" lon="14.36"><ele>1</ele><time>2024-06-02T09:00:00Z</time></trkpt></trkseg></trk>
              </gpx>.Save(unnamed)
         g.AddGPX(unnamed)
-        Assert.Equal({"", "Walk"}, g(unnamed).Keys.Cast(Of String).OrderBy(Function(k) k))
+        g.AddGPX(unnamed)
+        Assert.Equal({"", " (2)", "Walk"}, g(unnamed).Keys.Cast(Of String).OrderBy(Function(k) k))
     End Sub
 
     <Fact>
@@ -129,6 +132,10 @@ Public Class GeotaggerTests
         Assert.Equal(f1, g.isInInterval(photo))
         Assert.Equal(0D, g.GetCoordsByTime(f1, photo).Latitude)
         Assert.Equal("", g.isInInterval(Local(#6/3/2024 8:05:00 AM#)))
+        ' points 0.7 and 0.8 minutes from the photo: the nearer one
+        Dim f3 = WriteGpx("Sparse", New String()() {New String() {"1", "1", "2024-06-04T10:00:00Z"}, New String() {"2", "2", "2024-06-04T10:01:30Z"}})
+        g.AddGPX(f3)
+        Assert.Equal(1D, g.GetCoordsByTime(f3, Local(#6/4/2024 10:00:42 AM#)).Latitude)
     End Sub
 
     <Fact>

@@ -289,8 +289,9 @@ Public Class GPXUtilClass
                     mTrack = Nothing
                     mTrack.Name = mGPXname
                     mTrack.TrackPoints = mTrackArray
-                    ' Track names must be unique within a file, because a duplicate makes Add
-                    ' throw, and the outer Catch then stops reading the remaining tracks.
+                    ' Track names are keys, so a name met before in this file gets the track's
+                    ' number, and the track is kept with the ones after it.
+                    If ht.ContainsKey(mTrack.Name) Then mTrack.Name &= " (" & (ht.Count + 1) & ")"
                     ht.Add(mTrack.Name, mTrack)
                     mTrack = Nothing
                 End If
@@ -304,10 +305,9 @@ Public Class GPXUtilClass
         ' mGPXTracks always refers to the last file added, so TrackPointsCount counts that file's
         ' tracks only.
         mGPXTracks = ht
-        ' Hashtable.Add throws ArgumentException if this filename is already loaded, and nothing
-        ' catches it here, so call RemoveGPX first to reload a file. A file that failed to parse
+        ' A file that is already loaded is read again in its place. A file that failed to parse
         ' is still registered, with an empty track table.
-        mGPXdata.Add(Filename, mGPXTracks)
+        mGPXdata(Filename) = mGPXTracks
     End Sub
 
     ''' <summary>
@@ -457,7 +457,7 @@ Public Class GPXUtilClass
     Function GetCoordsByTime(ByVal Filename As String, ByVal Datum As Date) As Coordinate
         Dim Res As Coordinate
         Dim BestValue As Double = Double.MaxValue
-        Dim BestMinutes As Integer = Integer.MaxValue
+        Dim BestMinutes As Double = Double.MaxValue
         Dim mTrackPoint As New GPXTrkPoint
         Dim mTrackPointsHT As New Hashtable
         Dim mTrackWalk As New GPXTrack
@@ -473,8 +473,7 @@ Public Class GPXUtilClass
                     mTrackPoint = ltrkpoint
                     BestValue = Math.Abs(mTrackPoint.Datum.Subtract(Datum).TotalMinutes)
                     If (BestValue < My.Settings.geotagger_search_interval) And (BestValue < BestMinutes) Then
-                        ' The kept distance is rounded, so 1.6 minutes is stored as 2.
-                        BestMinutes = CInt(BestValue)
+                        BestMinutes = BestValue
                         Res.Altitude = mTrackPoint.Altitude
                         Res.Latitude = mTrackPoint.Latitude
                         Res.Longitude = mTrackPoint.Longitude
