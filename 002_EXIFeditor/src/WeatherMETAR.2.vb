@@ -75,7 +75,7 @@ Public Class WeatherMETAR
             SaS.CalculateSolarTimes(CDbl(myWeather.Latitude), CDbl(myWeather.Longitude), myWeather.ObservationTime, SR, SS, TC)
 
             'Is day
-            If (Date.UtcNow > SR And Now < TC) Then
+            If (Date.UtcNow > SR And Date.UtcNow < TC) Then
                 Select Case myWeather.Clouds.ToLower
 
                     Case "clear sky"
