@@ -1010,7 +1010,7 @@ Public Class RemoveTagsWizard
         Try
             myrename = New RenamePatternClass(MDXML)
             If CheckBox2.Checked And Not TextBox2.Text = "" Then
-                result = myrename.GetRenamedFilename(TextBox2.Text, Path.GetFileName(f))
+                result = Path.GetFileName(myrename.GetRenamedFilename(TextBox2.Text, f))
             Else
                 result = Path.GetFileName(f)
             End If
