@@ -300,8 +300,8 @@ Partial Public Class Form1
                     For Each d In Me.MData.Values
 
                         ' Each line is TagClass;Tag;Name;Type;Value, with the raw Value and not
-                        ' GetStringValue.
-                        soubor.WriteLine(d.TagClass & ";" & d.Tag & ";" & d.Name & ";" & d.Type & ";" & d.Value)
+                        ' GetStringValue, except for an array (bytes, GPS parts), which text cannot join.
+                        soubor.WriteLine(d.TagClass & ";" & d.Tag & ";" & d.Name & ";" & d.Type & ";" & If(TypeOf d.Value Is Array, EXIFeditor.Metadata.GetStringValue(d), d.Value))
                     Next
                     soubor.WriteLine(MDXML.Get_MessagesByID(11))
                     soubor.Close()
@@ -385,7 +385,7 @@ Partial Public Class Form1
                     .WriteAttributeString("Name", d.Name)
                     .WriteAttributeString("Type", d.Type)
                     ' The XML Value goes through GetStringValue, whereas the text export writes
-                    ' d.Value directly.
+                    ' d.Value directly unless it is an array.
                     .WriteAttributeString("Value", EXIFeditor.Metadata.GetStringValue(d))
                     .WriteEndElement()
                 Next
