@@ -111,10 +111,10 @@ Public Class FillInfoHTML
 
         Try
             Select Case Typ
-                Case EXIFeditor.Metadata.Metadata_Class.IFD0 : tmpstr = "IFD"
+                Case EXIFeditor.Metadata.Metadata_Class.IFD0 : tmpstr = "IFD0"
                 Case EXIFeditor.Metadata.Metadata_Class.EXIF : tmpstr = "EXIF"
                 Case EXIFeditor.Metadata.Metadata_Class.IPTC : tmpstr = "IPTC"
-                Case EXIFeditor.Metadata.Metadata_Class.GPSinfo : tmpstr = "GPS"
+                Case EXIFeditor.Metadata.Metadata_Class.GPSinfo : tmpstr = "GPSINFO"
                 Case EXIFeditor.Metadata.Metadata_Class.XMP : tmpstr = "XMP"
                 Case EXIFeditor.Metadata.Metadata_Class.tEXt : tmpstr = "TEXT"
             End Select
@@ -127,7 +127,8 @@ Public Class FillInfoHTML
             vysledek += "</tr>"
 
             For Each veta In my_MD.Values
-                If veta.TagClass.ToUpper = tmpstr Then
+                ' EXIF rows are split into sections by their IFD (IFD0, Exif, GPSInfo).
+                If If(veta.TagClass.ToUpper = "EXIF", veta.IFD.ToUpper, veta.TagClass.ToUpper) = tmpstr Then
                     vysledek += "<tr>"
                     vysledek += String.Format("<td class=""bunka"" title=""{1}"">{0}</td>", System.Net.WebUtility.HtmlEncode(veta.Tag), System.Net.WebUtility.HtmlEncode(veta.Description))
                     vysledek += String.Format("<td class=""bunka"" >{0}</td>", System.Net.WebUtility.HtmlEncode(veta.Name))
@@ -195,7 +196,7 @@ Public Class FillInfoHTML
                         .WriteElementString("Class", veta.TagClass)
                         .WriteElementString("TagName", veta.Name)
                         .WriteElementString("Type", veta.Type)
-                        .WriteElementString("Value", EXIFeditor.Metadata.GetStringValue(veta).ToString)
+                        .WriteElementString("Value", EXIFeditor.Metadata.GetStringValue(veta))
                         .WriteElementString("X-path", veta.Xpath)
                         .WriteEndElement()
                     Next

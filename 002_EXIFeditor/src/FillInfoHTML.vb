@@ -96,13 +96,13 @@ Public Class FillInfoHTML
         Try
             Select Case Typ
                 Case Metadata_Class.IFD0
-                    txt = "IFD"
+                    txt = "IFD0"
                 Case Metadata_Class.EXIF
                     txt = "EXIF"
                 Case Metadata_Class.IPTC
                     txt = "IPTC"
                 Case Metadata_Class.GPSinfo
-                    txt = "GPS"
+                    txt = "GPSINFO"
                 Case Metadata_Class.XMP
                     txt = "XMP"
                 Case Metadata_Class.tEXt
@@ -118,7 +118,8 @@ Public Class FillInfoHTML
             ret &= "</tr>"
 
             For Each m As MD_row In my_MD.Values
-                If m.TagClass.ToUpper = txt Then
+                ' EXIF rows are split into sections by their IFD (IFD0, Exif, GPSInfo).
+                If If(m.TagClass.ToUpper = "EXIF", m.IFD.ToUpper, m.TagClass.ToUpper) = txt Then
                     ret &= "<tr>"
                     ret &= String.Format("<td class=""bunka"" title=""{1}"">{0}</td>", System.Net.WebUtility.HtmlEncode(m.Tag), System.Net.WebUtility.HtmlEncode(m.Description))
                     ret &= String.Format("<td class=""bunka"" >{0}</td>", System.Net.WebUtility.HtmlEncode(m.Name))
@@ -196,7 +197,7 @@ Public Class FillInfoHTML
                         .WriteElementString("Class", m.TagClass)
                         .WriteElementString("TagName", m.Name)
                         .WriteElementString("Type", m.Type)
-                        .WriteElementString("Value", GetStringValue(m).ToString)
+                        .WriteElementString("Value", GetStringValue(m))
                         .WriteElementString("X-path", m.Xpath)
 
                         .WriteEndElement()
