@@ -875,6 +875,8 @@ Public Class Metadata
         Dim Min As Double = 0
         Dim s As String = ""
         Try
+            ' The hemisphere is written by GetGPSRef, so only the size of the value goes here.
+            Value = Math.Abs(Value)
             Deg = Math.Floor(Value)
             s = CStr(Deg) & "° "
             Rem1 = Math.Floor((Value - Deg) * 60)
@@ -1304,12 +1306,13 @@ Public Class Metadata
                 myStream.Close()
                 SaveStream.Close()
                 ' SaveAs permanently redirects this instance to the new name, including later
-                ' saves and GetFileType.
+                ' saves and GetFileType. The file time still comes from the file read here.
+                Dim Zdroj As String = Me.myFilename
                 If Not SaveAs = "" Then
                     Me.myFilename = SaveAs
                 End If
                 zaznam = New Log
-                zaznam = UlozitSoubor(tempfile, Me.myFilename, MEcmd, DestinationPath)
+                zaznam = UlozitSoubor(tempfile, Me.myFilename, Zdroj, MEcmd, DestinationPath)
                 Me.mLogList.Add(zaznam)
             Catch ex As Exception
                 zaznam = New Log
@@ -1394,6 +1397,7 @@ Public Class Metadata
 
     Private Function UlozitSoubor(ByVal NewFileName As String _
                                   , ByVal OriginalFilename As String _
+                                  , ByVal SourceFilename As String _
                                   , ByVal MEcmd As Boolean _
                                   , Optional ByVal DestPath As String = "") As Log
         Dim zaznam As Metadata.Log = New Metadata.Log
@@ -1410,16 +1414,16 @@ Public Class Metadata
             zaznam.operace = Me.MDxml.Get_MessagesByID(64, "")
             zaznam.isSaveAction = True
             m.ReadAllMetadata()
-            ' With mode 0 the temp file gets the original's write time, and File.Copy keeps the
+            ' With mode 0 the temp file gets the source's write time, and File.Copy keeps the
             ' source's last write time on Windows, so the written file keeps its old date.
             If My.Settings.FDO_date_mode = 0 Then
-                System.IO.File.SetLastWriteTime(NewFileName, System.IO.File.GetLastWriteTime(OriginalFilename))
+                System.IO.File.SetLastWriteTime(NewFileName, System.IO.File.GetLastWriteTime(SourceFilename))
             End If
 
             If My.Settings.FDO_date_mode = 2 Then 'vysledny soubor zmena na datum podle existuje
                 Dim MDdatetag As String = My.Settings.FDO_date_option_tag
                 DTOstring = CStr(CType(MData(MDdatetag), MD_row).Value)
-                DateTimeOriginal = System.IO.File.GetLastWriteTime(OriginalFilename)
+                DateTimeOriginal = System.IO.File.GetLastWriteTime(SourceFilename)
                 Try
                     ' If the tag value cannot be converted, the original file's write time is used
                     ' instead.

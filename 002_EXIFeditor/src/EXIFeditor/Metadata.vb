@@ -1003,6 +1003,8 @@ Public Class Metadata
         x = 0 : menit = 0 : vteryn = 0
         Dim strx As String = ""
         Try
+            ' The hemisphere is written by GetGPSRef, so only the size of the value goes here.
+            Value = Math.Abs(Value)
             x = Math.Floor(Value) : strx = x & "° "
             menit = Math.Floor((Value - x) * 60) : strx &= menit & """ "
             vteryn = Math.Round(((Value - x - (menit / 60)) * 3600), 2) : strx &= vteryn & "'"
@@ -1379,10 +1381,11 @@ Public Class Metadata
                 FS_Source.Close()
                 TempFile.Close()
                 ' From here on this object and the save step refer to the SaveAs path, including
-                ' the file time and backup taken in output mode 0.
+                ' the backup taken in output mode 0; the file time comes from the file read here.
+                Dim Zdroj As String = myFilename
                 If Not SaveAs = "" Then myFilename = SaveAs
                 log = New Log()
-                log = UlozitSoubor(FS_temp_file, myFilename, MEcmd, DestinationPath)
+                log = UlozitSoubor(FS_temp_file, myFilename, Zdroj, MEcmd, DestinationPath)
                 mdrl.Add(log)
             Catch ex As Exception
                 FS_Source.Close()
@@ -1474,7 +1477,7 @@ Public Class Metadata
     ''' temp file's last-write time on the target, which is why the time is set on the temp file
     ''' before copying.
     ''' </summary>
-    Private Function UlozitSoubor(ByVal NewFileName As String, ByVal OriginalFilename As String, ByVal MEcmd As Boolean, Optional ByVal DestPath As String = "") As Log
+    Private Function UlozitSoubor(ByVal NewFileName As String, ByVal OriginalFilename As String, ByVal SourceFilename As String, ByVal MEcmd As Boolean, Optional ByVal DestPath As String = "") As Log
         Dim mymd As New Metadata(NewFileName)
         Dim h As New System.Collections.Hashtable
         Dim log As New Log
@@ -1486,9 +1489,9 @@ Public Class Metadata
             log.isSaveAction = True
             mymd.ReadAllMetadata()
 
-            ' Mode 0 carries the original's last-write time over.
+            ' Mode 0 carries the source file's last-write time over.
             If My.Settings.FDO_date_mode = 0 Then
-                System.IO.File.SetLastWriteTime(NewFileName, System.IO.File.GetLastWriteTime(OriginalFilename))
+                System.IO.File.SetLastWriteTime(NewFileName, System.IO.File.GetLastWriteTime(SourceFilename))
             End If
 
             ' zachování data vybraného tagu
@@ -1496,7 +1499,7 @@ Public Class Metadata
                 Dim Tag As String = My.Settings.FDO_date_option_tag
                 Dim mdr0 As Metadata.MD_row = h.Item(Tag)
                 Dim tS As String = CStr(mdr0.Value)
-                Dim Mdat As Date = System.IO.File.GetLastWriteTime(OriginalFilename)
+                Dim Mdat As Date = System.IO.File.GetLastWriteTime(SourceFilename)
                 ' A tag value that CDate cannot read leaves the original file's time in place.
                 Try
                     Mdat = CDate(tS)
