@@ -300,7 +300,8 @@ Partial Public Class Form1
                     For Each d In Me.MData.Values
 
                         ' Each line is TagClass;Tag;Name;Type;Value, with the raw Value and not
-                        ' GetStringValue, except for an array (bytes, GPS parts), which text cannot join.
+                        ' GetStringValue, except for an array (bytes, GPS parts), which & cannot
+                        ' join to text.
                         soubor.WriteLine(d.TagClass & ";" & d.Tag & ";" & d.Name & ";" & d.Type & ";" & If(TypeOf d.Value Is Array, EXIFeditor.Metadata.GetStringValue(d), d.Value))
                     Next
                     soubor.WriteLine(MDXML.Get_MessagesByID(11))

@@ -15,8 +15,8 @@ Public Class SOAPbinder
             Case "MetaEditor"
                 Return Type.GetType("EXIFeditor.EXIFeditor.PopisZmen")
             Case Else
-                ' a change list holds only the list, its records and their values (text, dates,
-                ' numbers and arrays of them); any other type stops the reading
+                ' A change list holds only the list, its records and their values (text, dates,
+                ' numbers and arrays of them); any other type stops the reading.
                 Dim t As Type = Type.GetType(String.Format("{0}, {1}", typeName, assemblyName))
                 Dim value As Type = If(t IsNot Nothing AndAlso t.IsArray, t.GetElementType, t)
                 If t Is GetType(ArrayList) OrElse (value IsNot Nothing AndAlso (value.IsPrimitive OrElse value Is GetType(String) OrElse
